@@ -121,24 +121,24 @@ Public Class OPSTrafficInformation
         End If
 
         ' ServicesState: Image/Search ... ------------------------------------------
-        If rh.Item(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.green Then
+        If rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.green Then
             gServicesState.Images.Green += 1
         End If
-        If rh.Item(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.yellow Then
+        If rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.yellow Then
             gServicesState.Images.Yellow += 1
         End If
-        If rh.Item(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.red Then
+        If rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.red Then
             gServicesState.Images.Red += 1
         End If
-        If rh.Item(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.black Then
+        If rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.black Then
             gServicesState.Images.Black += 1
         End If
-        If rh.Item(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.unknown Then
+        If rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.unknown Then
             gServicesState.Images.Unknown += 1
         End If
 
         ' versch. Werte: ------------------------------------------------------------
-        gServicesState.Images.LastRequestLimit = rh.Item(OPSResponseHeader.enumThrottlingService.images).RequestLimit
+        gServicesState.Images.LastRequestLimit = rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).RequestLimit
 
         ' Rejection ---------------------------------------------------------------
         gLastRejectionReason = rh.RejectionReason
@@ -288,7 +288,7 @@ Public Class OPSTrafficInformation
 
         ' Unknown responses are neither stored nor counted, and leave the percentages from the
         ' previous call unchanged.
-        If rh.Item(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.unknown Then
+        If rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight = OPSResponseHeader.enumThrottlingTrafficLight.unknown Then
             Exit Sub
         End If
 
@@ -301,7 +301,7 @@ Public Class OPSTrafficInformation
         End If
 
         Try
-            arr(intCurrentPos) = rh.Item(OPSResponseHeader.enumThrottlingService.images).TrafficLight
+            arr(intCurrentPos) = rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight
 
         Catch ex As Exception
         End Try

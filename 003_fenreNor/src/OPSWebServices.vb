@@ -345,7 +345,7 @@ Public Class OPSWebServices
 
                         ' Parts with start page 0 get no range. The FullDocument entry is skipped
                         ' because it is added separately below.
-                        If objDokumentteil.StartPage > 0 And Not objDokumentteil.Dokumentteil = Dokumentteile.enumDokumentteil.FullDocument Then
+                        If objDokumentteil.StartPage > 0 And Not objDokumentteil.Dokumentteil = Dokumentteile.e_Dokumentteile.FullDocument Then
 
                             'Suche nach dem nächsten Startwert und trage diesen als Ende ein
                             For i5 = 0 To objDocument.AnzahlDokumentteile - 1
@@ -373,7 +373,7 @@ Public Class OPSWebServices
 
                     ' Appended after the range loop so it covers the whole document, pages 1 to
                     ' NumberOfPages, regardless of the section ranges.
-                    objDocument.AddDokumentTeil(Dokumentteile.enumDokumentteil.FullDocument, 1, objDocument.NumberOfPages)
+                    objDocument.AddDokumentTeil(Dokumentteile.e_Dokumentteile.FullDocument, 1, objDocument.NumberOfPages)
 
                     objDocument.DetailStatus = Patent.Dokument.DocumentDetailStatus.retrieved
 

@@ -194,6 +194,18 @@ Public Class PDF
       End Sub
 
       ''' <summary>
+      ''' Queues one page download per entry of gSeiten and sets the TaskManager going.
+      ''' </summary>
+      Public Sub StartDownload()
+         gStartZeit = New System.TimeSpan(Now.Ticks)
+         If gCallback IsNot Nothing Then gCallback.Invoke(Meldung.DownloadGestartet, Me)
+         For a As Integer = 0 To gSeiten.GetLength(0) - 1
+            gArrSeiten.Add(StarteSeitenDownload(gSeiten(a), 1))
+         Next a
+         TaskManager.DoThreadVerwaltung()
+      End Sub
+
+      ''' <summary>
       ''' The thread is only handed to the TaskManager queue, not started here. The returned info
       ''' has no Dateiname until the ok callback fills it in.
       ''' </summary>

@@ -40,6 +40,12 @@ Public Class Patent
         End Get
     End Property
 
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As Dokument
+        Get
+            Return Me.gObjDokumente.Item(Index)
+        End Get
+    End Property
+
     Public ReadOnly Property FamilyDocumentStatus As enumFamilyDocumentStatus
         Get
             FamilyDocumentStatus = gFamilyDocumentStatus
@@ -312,7 +318,7 @@ Public Class Patent
             Family
         End Enum
         Structure structDokumentteil
-            Dim Dokumentteil As Dokumentteile.a
+            Dim Dokumentteil As Dokumentteile.e_Dokumentteile
             Dim StartPage As Integer
             Dim EndPage As Integer
         End Structure
@@ -332,7 +338,7 @@ Public Class Patent
                 DokumentteileArray = gArrDokumentteile
             End Get
         End Property
-        Public Sub AddDokumentTeil(ByVal DokTeil As Dokumentteile.a, ByVal StartPage As Integer, ByVal EndPage As Integer)
+        Public Sub AddDokumentTeil(ByVal DokTeil As Dokumentteile.e_Dokumentteile, ByVal StartPage As Integer, ByVal EndPage As Integer)
             Dim objDokumentteil As structDokumentteil
             Dim i As Integer
             If gArrDokumentteile.Count = 0 Then 'Dokumentteile num Array erstellen, falls noch nicht geschehen
@@ -353,7 +359,7 @@ Public Class Patent
             Next
         End Sub
         Public Sub AddDokumentTeil(ByVal XML_Kennung As String, ByVal StartPage As Integer)
-            Dim objDokumentteile As Dokumentteile.a
+            Dim objDokumentteile As Dokumentteile.e_Dokumentteile
             Dim i As Integer
             Dim tmpXML_Kennung As String
             Dim objDokumentteil As structDokumentteil
@@ -410,7 +416,7 @@ Public Class Patent
         Public Function GetDokumentteil(ByVal Index As Integer) As structDokumentteil
             Return gArrDokumentteile.Item(Index)
         End Function
-        Public Function GetDokumentteil(ByVal Inhaltsart As Dokumentteile.a) As structDokumentteil
+        Public Function GetDokumentteil(ByVal Inhaltsart As Dokumentteile.e_Dokumentteile) As structDokumentteil
             Dim i As Integer
             Dim objDokumentteil As structDokumentteil
             For i = 0 To gArrDokumentteile.Count - 1
@@ -419,10 +425,10 @@ Public Class Patent
             Next
             Return objDokumentteil
         End Function
-        Public Function GetDokumentteile() As Dokumentteile.a
+        Public Function GetDokumentteile() As Dokumentteile.e_Dokumentteile
             Dim i As Integer
             Dim objDokumentteil As structDokumentteil
-            Dim tmpInhaltsart As Dokumentteile.a
+            Dim tmpInhaltsart As Dokumentteile.e_Dokumentteile
             For i = 0 To gArrDokumentteile.Count - 1
                 objDokumentteil = gArrDokumentteile.Item(i)
                 If objDokumentteil.StartPage > 0 Then
@@ -457,10 +463,10 @@ Public Class Patent
             End Set
         End Property
 
-        Public Function DateiHerunterladen(ByVal Inhalt As Dokumentteile.a, ByVal Pfad As String, ByVal CallbackDelegate As DateiHerunterladenCallback) As Integer
+        Public Function DateiHerunterladen(ByVal Inhalt As Dokumentteile.e_Dokumentteile, ByVal Pfad As String, ByVal CallbackDelegate As DateiHerunterladenCallback) As Integer
             If gImageLink = Nothing Then Return -1
             If GetDatei(Inhalt) Is Nothing = False Then
-            ElseIf Inhalt = Dokumentteile.a.FullDocument And gNumberOfPages = 0 Then
+            ElseIf Inhalt = Dokumentteile.e_Dokumentteile.FullDocument And gNumberOfPages = 0 Then
                 Return -1
             Else
                 Return gObjDateien.Add(Inhalt, Pfad, Me, CallbackDelegate)
@@ -478,7 +484,7 @@ Public Class Patent
             End Get
         End Property
 
-        Public Function GetDatei(ByVal Dokumentteil As Dokumentteile.a) As Datei
+        Public Function GetDatei(ByVal Dokumentteil As Dokumentteile.e_Dokumentteile) As Datei
             Dim i As Integer
             For i = 0 To Me.Dateien.Count - 1
                 If Dateien(i).Inhalt = Dokumentteil Then Return Me.Dateien(i)
@@ -490,7 +496,7 @@ Public Class Patent
             Private arrFiles As New ArrayList
             Public Sub New()
             End Sub
-            Friend Function Add(ByVal Inhalt As Dokumentteile.a, ByVal Pfad As String, ByVal Dokument As Dokument, ByVal CallbackDelegate As Patent.Dokument.DateiHerunterladenCallback) As Integer
+            Friend Function Add(ByVal Inhalt As Dokumentteile.e_Dokumentteile, ByVal Pfad As String, ByVal Dokument As Dokument, ByVal CallbackDelegate As Patent.Dokument.DateiHerunterladenCallback) As Integer
                 Dim tmpPatentDatei As New Patent.Dokument.Datei(Inhalt, Pfad, Dokument, CallbackDelegate)
                 Return arrFiles.Add(tmpPatentDatei)
             End Function
@@ -528,7 +534,7 @@ Public Class Patent
             Private gPfadDateiname As String
             Private gPfad As String
             Private gDateiname As String
-            Private gInhalt As Dokumentteile.a
+            Private gInhalt As Dokumentteile.e_Dokumentteile
             Private gAnzahlSeiten As Integer
             Private gAnzahlSeitenGeladen As Integer
 
@@ -557,7 +563,7 @@ Public Class Patent
                     Return gDateiname
                 End Get
             End Property
-            ReadOnly Property Inhalt As Dokumentteile.a
+            ReadOnly Property Inhalt As Dokumentteile.e_Dokumentteile
                 Get
                     Return gInhalt
                 End Get
@@ -652,13 +658,13 @@ Public Class Patent
 
                 End Function
             End Class
-            Public Sub New(ByVal Inhalt As Dokumentteile.a, ByVal Pfad As String, ByVal Dokument As Dokument, ByVal CallbackDelegate As DateiHerunterladenCallback)
+            Public Sub New(ByVal Inhalt As Dokumentteile.e_Dokumentteile, ByVal Pfad As String, ByVal Dokument As Dokument, ByVal CallbackDelegate As DateiHerunterladenCallback)
                 gDokument = Dokument
                 gDateiHerunterladenCallbackFunktion = CallbackDelegate
                 Inhalt = Inhalt And Dokument.GetDokumentteile
                 gInhalt = Inhalt
                 gDateiname = Dokument.Country & Dokument.Doc_Number & Dokument.Kind
-                If Inhalt <> Dokumentteile.a.FullDocument Then
+                If Inhalt <> Dokumentteile.e_Dokumentteile.FullDocument Then
                     gDateiname = gDateiname & "_"
                     Dim tmpWert As Integer
                     For i As Integer = 1 To Dokumentteile.Count - 1

@@ -1,0 +1,64 @@
+Imports System.IO
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Answers every message box that the code under test opens on this thread and keeps its text.
+''' </summary>
+Friend Class MsgBoxHelfer
+    Implements IDisposable
+
+    Public ReadOnly Texte As New List(Of String)
+    Private WithEvents gTimer As New Timer With {.Interval = 50}
+    Private ReadOnly gAntwort As DialogResult
+    Private ReadOnly gBeantwortet As New HashSet(Of Form)
+
+    Public Sub New(Optional ByVal Antwort As DialogResult = DialogResult.OK)
+        gAntwort = Antwort
+        gTimer.Start()
+    End Sub
+
+    Private Sub gTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles gTimer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" AndAlso gBeantwortet.Add(f) Then
+                Texte.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.DialogResult = gAntwort
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        gTimer.Dispose()
+    End Sub
+End Class
+
+Friend Module Hilfen
+
+    ''' <summary>Pumps messages until the condition holds; False after the timeout.</summary>
+    Public Function Warte(ByVal Bedingung As Func(Of Boolean), Optional ByVal Sekunden As Integer = 20) As Boolean
+        Dim Ende As Date = Now.AddSeconds(Sekunden)
+        Do Until Bedingung()
+            If Now > Ende Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    Public Function NeuerOrdner() As String
+        Dim Pfad As String = Path.Combine(Path.GetTempPath(), "t" & Guid.NewGuid.ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(Pfad)
+        Return Pfad
+    End Function
+
+    Public Function Bash(ByVal Befehl As String) As String
+        Dim psi As New ProcessStartInfo("bash", "-c """ & Befehl.Replace("""", "\""") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(psi)
+            Dim Ausgabe As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return Ausgabe
+        End Using
+    End Function
+
+End Module
