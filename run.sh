@@ -1,5 +1,5 @@
 #!/bin/bash
-# Builds and starts a part under Mono:  ./run.sh test | uninstall
+# Builds and starts a part under Mono:  ./run.sh test | uninstall | zaltetia [arguments]
 set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
@@ -10,5 +10,15 @@ fi
 case "$1" in
   test) dotnet test Solution.slnx ;;
   uninstall) dotnet build 001_Uninstall/src/Uninstall.vbproj && mono 001_Uninstall/src/bin/Debug/net48/Uninstall.exe ;;
-  *) echo "usage: $0 test|uninstall"; exit 2 ;;
+  zaltetia)
+    dotnet build 002_zalteTia/src/zalteTia.vbproj -o out/zalteTia
+    dotnet build stubs/setup/setup.vbproj -o out/updates
+    cp stubs/updates/version.xml out/updates/
+    # The update source and the web service point at this machine.
+    sed -e "s#https://www.belremex.com/updates/zalteTia/#file://$PWD/out/updates/#" \
+        -e "s#http://www.belremex.com/pfpWebServices/#http://127.0.0.1:8731/pfpWebServices/#" \
+        002_zalteTia/src/App.config > out/zalteTia/zalteTia.exe.config
+    export temp="${temp:-/tmp}"
+    mono out/zalteTia/zalteTia.exe "${@:2}" ;;
+  *) echo "usage: $0 test|uninstall|zaltetia"; exit 2 ;;
 esac

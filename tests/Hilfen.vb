@@ -62,3 +62,33 @@ Friend Module Hilfen
     End Function
 
 End Module
+
+Friend Module ZalteTiaHilfen
+
+    Public ReadOnly UpdateQuelle As String = "/tmp/zalteTia-updatequelle"
+
+    ''' <summary>
+    ''' Points the application-data folder at a new empty folder and forgets the loaded user settings;
+    ''' returns the program's own folder there.
+    ''' </summary>
+    Public Function NeuesAppData() As String
+        Dim Home As String = NeuerOrdner()
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Home)
+        GetType(zalteTia.UserSettings).GetField("gSettings", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New zalteTia.UserSettings.structUserSettings)
+        UserSettingsNeuLaden()
+        Return Path.Combine(Home, "belremex", "belremex ixvorix")
+    End Function
+
+    ''' <summary>Makes the next read of UserSettings.Settings load the file again.</summary>
+    Public Sub UserSettingsNeuLaden()
+        GetType(zalteTia.UserSettings).GetField("gGeladen", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
+    End Sub
+
+    ''' <summary>Writes the update source's version file next to the stand-in setup.</summary>
+    Public Sub UpdateQuelleFuellen(ByVal Version As String, Optional ByVal Pflicht As Boolean = False)
+        Directory.CreateDirectory(UpdateQuelle)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "setup.exe"), Path.Combine(UpdateQuelle, "setup.exe"), True)
+        File.WriteAllText(Path.Combine(UpdateQuelle, "version.xml"), "<update version=""" & Version & """ mandatory=""" & Pflicht.ToString.ToLower & """ file=""setup.exe"" />")
+    End Sub
+
+End Module

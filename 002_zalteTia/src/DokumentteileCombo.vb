@@ -1,9 +1,9 @@
 Public Class DokumentteileCombo
 
-    Public Event ValueChanged(ByVal sender As Object, ByVal Dokumentteile As fenreNor.Dokumentteile.Dokumentteile)
+    Public Event ValueChanged(ByVal sender As Object, ByVal Dokumentteile As fenreNor.Dokumentteile.e_Dokumentteile)
     'Die TeileCheckboxen werden in diese Struktur geschrieben
     Private Structure structTeileCheckboxen
-        Dim Inhalt As fenreNor.Dokumentteile.Dokumentteile
+        Dim Inhalt As fenreNor.Dokumentteile.e_Dokumentteile
         Dim cb As CheckBox
     End Structure
     Private gDokTeileCheckboxen(fenreNor.Dokumentteile.Count - 1) As structTeileCheckboxen
@@ -14,13 +14,13 @@ Public Class DokumentteileCombo
     Private gStartZeit As Date
     Private gDropDownPanelMaxHeight As Integer
     Private gInhaltePause As Boolean
-    Private gDokTeile As fenreNor.Dokumentteile.Dokumentteile
+    Private gDokTeile As fenreNor.Dokumentteile.e_Dokumentteile
 
-    Property DokTeile() As fenreNor.Dokumentteile.Dokumentteile
+    Property DokTeile() As fenreNor.Dokumentteile.e_Dokumentteile
         Get
             Return gDokTeile
         End Get
-        Set(ByVal Wert As fenreNor.Dokumentteile.Dokumentteile)
+        Set(ByVal Wert As fenreNor.Dokumentteile.e_Dokumentteile)
             ' The setter may run before Load, so the checkboxes must already exist here.
             Init_Controls()
             ' Values assigned from outside always resolve a mixed value to the full document.
@@ -134,7 +134,7 @@ Public Class DokumentteileCombo
     End Sub
 
     Private Sub cbInhalte_CheckedChange(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim gx As fenreNor.Dokumentteile.Dokumentteile
+        Dim gx As fenreNor.Dokumentteile.e_Dokumentteile
         Dim cbHproblem As Boolean = False
         ' This is worked out before the pause check. Ticking the first checkbox lets the full
         ' document win over any other parts still ticked. Any other click drops the full-document
@@ -151,9 +151,9 @@ Public Class DokumentteileCombo
         DokTeile = gx
 
     End Sub
-    Private Function GetCheckedDokumentteile() As fenreNor.Dokumentteile.Dokumentteile
+    Private Function GetCheckedDokumentteile() As fenreNor.Dokumentteile.e_Dokumentteile
         Dim g As Integer
-        Dim gx As fenreNor.Dokumentteile.Dokumentteile
+        Dim gx As fenreNor.Dokumentteile.e_Dokumentteile
         For g = 0 To gDokTeileCheckboxen.Length - 1
             If gDokTeileCheckboxen(g).cb.Checked Then gx = gx Or gDokTeileCheckboxen(g).Inhalt
         Next
@@ -166,13 +166,13 @@ Public Class DokumentteileCombo
     ''' priority, the value collapses to FullDocument alone. Without it, Xor clears exactly the
     ''' FullDocument bits and keeps the rest.
     ''' </summary>
-    Private Function Normalisieren(ByVal DokTeile As fenreNor.Dokumentteile.Dokumentteile, ByVal FullDocumentPriority As Boolean) As fenreNor.Dokumentteile.Dokumentteile
-        If (DokTeile And fenreNor.Dokumentteile.FullDocument) = fenreNor.Dokumentteile.FullDocument Then
-            If DokTeile <> fenreNor.Dokumentteile.FullDocument Then
+    Private Function Normalisieren(ByVal DokTeile As fenreNor.Dokumentteile.e_Dokumentteile, ByVal FullDocumentPriority As Boolean) As fenreNor.Dokumentteile.e_Dokumentteile
+        If (DokTeile And fenreNor.Dokumentteile.e_Dokumentteile.FullDocument) = fenreNor.Dokumentteile.e_Dokumentteile.FullDocument Then
+            If DokTeile <> fenreNor.Dokumentteile.e_Dokumentteile.FullDocument Then
                 If FullDocumentPriority Then
-                    DokTeile = fenreNor.Dokumentteile.FullDocument
+                    DokTeile = fenreNor.Dokumentteile.e_Dokumentteile.FullDocument
                 Else
-                    DokTeile = DokTeile Xor fenreNor.Dokumentteile.FullDocument
+                    DokTeile = DokTeile Xor fenreNor.Dokumentteile.e_Dokumentteile.FullDocument
                 End If
             End If
         End If
@@ -221,7 +221,7 @@ Public Class DokumentteileCombo
 
     Private Sub DropDownClose()
         ' An empty choice falls back to the full document when the panel closes.
-        If GetCheckedDokumentteile() = 0 Then DokTeile = fenreNor.Dokumentteile.FullDocument
+        If GetCheckedDokumentteile() = 0 Then DokTeile = fenreNor.Dokumentteile.e_Dokumentteile.FullDocument
         gTimer.Stop()
         gPanel.Top = 0 - gDropDownPanelMaxHeight
         gForm.Hide()

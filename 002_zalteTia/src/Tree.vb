@@ -150,7 +150,7 @@ Public Class Tree
 
     ''' <summary>
     ''' May run on a worker thread, once per patent. An entry counts as finished only for
-    ''' Kein_Fehler or Unbekannt. MehrereKodierungen and any other value leave Done unset, so the
+    ''' OK or OPS_ERROR. Ambiguous and any other value leave Done unset, so the
     ''' batch stays open until a later callback marks that patent. Callbacks arriving after
     ''' StopAddBatch are ignored.
     ''' </summary>
@@ -166,12 +166,12 @@ Public Class Tree
             End If
         Next
         Select Case Fehler
-            Case fenreNor.OPSWebServices.OPS_Fehler.MehrereKodierungen
-            Case fenreNor.OPSWebServices.OPS_Fehler.Unbekannt
+            Case fenreNor.OPSWebServices.OPS_Fehler.Ambiguous
+            Case fenreNor.OPSWebServices.OPS_Fehler.OPS_ERROR
                 gAddBatchInfos(lAddBatchInfoIndex).Patent.Dokumente.Clear()
                 gAddBatchInfos(lAddBatchInfoIndex).Found = False
                 gAddBatchInfos(lAddBatchInfoIndex).Done = True
-            Case fenreNor.OPSWebServices.OPS_Fehler.Kein_Fehler
+            Case fenreNor.OPSWebServices.OPS_Fehler.OK
                 gAddBatchInfos(lAddBatchInfoIndex).Found = True
                 gAddBatchInfos(lAddBatchInfoIndex).Done = True
         End Select
@@ -231,7 +231,7 @@ Public Class Tree
         Dim elemNew As TreeNode
         For lAddBatchInfoIndex As Integer = 0 To gAddBatchInfos.Length - 1
             elemPatent = gAddBatchInfos(lAddBatchInfoIndex).Patent
-            ' Patents with no documents, such as those cleared on Unbekannt, get no node. The full
+            ' Patents with no documents, such as those cleared on OPS_ERROR, get no node. The full
             ' array is still passed to BatchAdded.
             If elemPatent.Dokumente.Count > 0 Then
                 elemNew = lBatchNode.Nodes.Add(elemPatent.Patentnummer)
@@ -239,7 +239,7 @@ Public Class Tree
                 lNodeInfo.Typ = NodeType.Patent
                 lNodeInfo.Patent = elemPatent
                 elemNew.Tag = lNodeInfo
-                If elemPatent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.FamilyFound Then elemNew.ForeColor = clrFamilyMember
+                If elemPatent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.Loaded Then elemNew.ForeColor = clrFamilyMember
 
                 For lIndex2 As Integer = 0 To elemPatent.Dokumente.Count - 1
                     TreeAddDocumentNode(elemPatent.Dokumente(lIndex2), elemNew)
@@ -367,9 +367,9 @@ Public Class Tree
                     NodeImageSet(PatentNode)
                     gefunden = True
                     Select Case elemPatent.FamilyDocumentStatus
-                        Case fenreNor.Patent.enumFamilyDocumentStatus.NotLoaded
+                        Case fenreNor.Patent.enumFamilyDocumentStatus.NotLoadedNotLoading
                         Case fenreNor.Patent.enumFamilyDocumentStatus.Loading
-                        Case fenreNor.Patent.enumFamilyDocumentStatus.FamilyFound
+                        Case fenreNor.Patent.enumFamilyDocumentStatus.Loaded
                             PatentNode.ForeColor = clrFamilyMember
                     End Select
                     '--- Wenn schon das richtige Patent gefunden wurde, das richtige Dokument kann nicht noch einmal vorkommen
@@ -470,7 +470,7 @@ Public Class Tree
                     cmLoadFamily.Enabled = True
                 Case NodeType.Patent
                     cmLoadFamily.Text = "Add Inpadoc family to " & lNodeInfo.Patent.Patentnummer
-                    If lNodeInfo.Patent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.NotLoaded Then
+                    If lNodeInfo.Patent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.NotLoadedNotLoading Then
                         cmLoadFamily.Enabled = True
                     Else
                         cmLoadFamily.Enabled = False
@@ -478,7 +478,7 @@ Public Class Tree
                     End If
                 Case NodeType.Dokument
                     cmLoadFamily.Text = "Add Inpadoc family to " & lNodeInfo.Dokument.Patent.Patentnummer
-                    If lNodeInfo.Dokument.Patent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.NotLoaded Then
+                    If lNodeInfo.Dokument.Patent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.NotLoadedNotLoading Then
                         cmLoadFamily.Enabled = True
                     Else
                         cmLoadFamily.Enabled = False
@@ -489,7 +489,7 @@ Public Class Tree
 
         ' The AndAlso chain guards each cast. cmPDFDownloadStart_Click relies on this and reads
         ' the selected document without checks.
-        cmPDFDownloadStart.Enabled = Not tv.SelectedNode Is Nothing AndAlso CType(tv.SelectedNode.Tag, structNodeInfo).Typ = NodeType.Dokument AndAlso CType(tv.SelectedNode.Tag, structNodeInfo).Dokument.DetailStatus = fenreNor.Patent.Dokument.DocumentDetailStatus.Found
+        cmPDFDownloadStart.Enabled = Not tv.SelectedNode Is Nothing AndAlso CType(tv.SelectedNode.Tag, structNodeInfo).Typ = NodeType.Dokument AndAlso CType(tv.SelectedNode.Tag, structNodeInfo).Dokument.DetailStatus = fenreNor.Patent.Dokument.DocumentDetailStatus.retrieved
 
         cmCollapse.Enabled = tv.Nodes.Count > 0
     End Sub
@@ -720,7 +720,7 @@ Public Class Tree
             For lIndex1 As Integer = 0 To tv.SelectedNode.Nodes.Count - 1
                 Dim lNodeinfo As structNodeInfo = CType(tv.SelectedNode.Nodes(lIndex1).Tag, structNodeInfo)
                 p = lNodeinfo.Patent
-                If p.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.NotLoaded Then
+                If p.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.NotLoadedNotLoading Then
                     p.LadeFamilienDokumenteThreadStart(AddressOf FamilyInquiryCallback)
                     ' Refreshes the patent icon now instead of waiting for the next tick.
                     AktualisiereTreePatent(p)
@@ -770,10 +770,10 @@ Public Class Tree
 #Region "--- image selection routine"
     ''' <summary>
     ''' Builds the image key as type letter plus three digits: B, P or D, then the download digit,
-    ''' the blink digit and the remarks digit. The download digit is 2 if any file is no_error, else
-    ''' 1 if any is downloading, else 0. The blink digit is gImageActiveState (1 or 2) while a file
-    ''' is unknown or the family is loading, else 0. The remarks digit is 1 if any document has
-    ''' remarks. Example: a patent with one downloading file, one unknown file and no remarks gives
+    ''' the blink digit and the remarks digit. The download digit is 2 if any file is complete, else
+    ''' 1 if any is in_progress, else 0. The blink digit is gImageActiveState (1 or 2) while a file
+    ''' is aborted_error or the family is loading, else 0. The remarks digit is 1 if any document has
+    ''' remarks. Example: a patent with one in_progress file, one aborted_error file and no remarks gives
     ''' "P110" on one tick and "P120" on the next. Every key must be one of those registered in New.
     ''' </summary>
     Private Sub NodeImageSet(ByVal n As TreeNode)
@@ -801,11 +801,11 @@ Public Class Tree
                         If Not lElemDocument.Remarks = Nothing Then lDocumentRemarks = True
                         For lIndex3 = 0 To lElemDocument.Dateien.Count - 1
                             Select Case lElemDocument.Dateien(lIndex3).DownloadStatus
-                                Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.downloading
+                                Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.in_progress
                                     lDSA = True
-                                Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.unknown
+                                Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.aborted_error
                                     lDSM = True
-                                Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.no_error
+                                Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.complete
                                     lDSM2 = True
                             End Select
                         Next
@@ -838,11 +838,11 @@ Public Class Tree
                     If Not lElemDocument.Remarks = Nothing Then lDocumentRemarks = True
                     For lIndex3 = 0 To lElemDocument.Dateien.Count - 1
                         Select Case lElemDocument.Dateien(lIndex3).DownloadStatus
-                            Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.downloading
+                            Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.in_progress
                                 lDSA = True
-                            Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.unknown
+                            Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.aborted_error
                                 lDSM = True
-                            Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.no_error
+                            Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.complete
                                 lDSM2 = True
                         End Select
                     Next
@@ -872,11 +872,11 @@ Public Class Tree
                 Dim lDSM2 As Boolean = False     '--- DownloadStatus Man
                 For lIndex3 = 0 To lNodeInfo.Dokument.Dateien.Count - 1
                     Select Case lNodeInfo.Dokument.Dateien(lIndex3).DownloadStatus
-                        Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.downloading
+                        Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.in_progress
                             lDSA = True
-                        Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.unknown
+                        Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.aborted_error
                             lDSM = True
-                        Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.no_error
+                        Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.complete
                             lDSM2 = True
                     End Select
                 Next

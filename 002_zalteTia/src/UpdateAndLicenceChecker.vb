@@ -1,4 +1,4 @@
-Imports pxqLicencingAndUpdating
+Imports lorvitoLicencingAndUpdating
 
 Public Class UpdateAndLicenceChecker
     Inherits System.ComponentModel.Component

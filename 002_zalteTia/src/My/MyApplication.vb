@@ -9,6 +9,9 @@ Namespace My
 
             'Proxy-Einstellungen für Updates übernehmen
             WebRequest.DefaultWebProxy.Credentials = CredentialCache.DefaultNetworkCredentials
+
+            'Ohne Verbindungsgrenze startet fenreNor keinen Download-Thread
+            fenreNor.Settings.VeryMaxParallelInternetConnections = 5
             With UserSettings.Settings
 
                 'Einstellung "Anmeldedaten für EPO" übernehmen
