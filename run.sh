@@ -13,11 +13,15 @@ case "$1" in
   zaltetia)
     dotnet build 002_zalteTia/src/zalteTia.vbproj -o out/zalteTia
     dotnet build stubs/setup/setup.vbproj -o out/updates
+    dotnet build stubs/OPSServer/OPSServer.vbproj -o out/ops
     cp stubs/updates/version.xml out/updates/
-    # The update source and the web service point at this machine.
+    # The update source, the web service and the OPS service point at this machine.
     sed -e "s#https://www.belremex.com/updates/zalteTia/#file://$PWD/out/updates/#" \
         -e "s#http://www.belremex.com/pfpWebServices/#http://127.0.0.1:8731/pfpWebServices/#" \
+        -e "s#https://ops.epo.org/#http://127.0.0.1:8730/#" \
         002_zalteTia/src/App.config > out/zalteTia/zalteTia.exe.config
+    mono out/ops/OPSServer.exe 8730 ixvorix-key ixvorix-secret &
+    trap "kill $!" EXIT
     export temp="${temp:-/tmp}"
     mono out/zalteTia/zalteTia.exe "${@:2}" ;;
   *) echo "usage: $0 test|uninstall|zaltetia"; exit 2 ;;

@@ -92,3 +92,50 @@ Friend Module ZalteTiaHilfen
     End Sub
 
 End Module
+
+''' <summary>
+''' Starts the OPS stand-in on the port that the tests' config gives fenreNor, as the host would
+''' set fenreNor up, with fresh traffic information.
+''' </summary>
+Friend Module OpsHilfen
+
+    Public Const Key As String = "testkey"
+    Public Const Secret As String = "testsecret"
+    Public Const Basis As String = "http://127.0.0.1:8740/"
+    Private gServer As Process
+
+    Public Sub OpsStarten(ParamArray Optionen() As String)
+        OpsBeenden()
+        Warte(Function() fenreNor.TaskManager.ThreadsRunning + fenreNor.TaskManager.ThreadsWaiting + fenreNor.TaskManager.ThreadsEntfernen = 0)
+        Threading.Thread.Sleep(300)
+        GetType(fenreNor.TaskManager).GetField("gTrafficInformation", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New fenreNor.OPSTrafficInformation)
+        fenreNor.Settings.VeryMaxParallelInternetConnections = 5
+        ' Without an entry assembly, Mono's settings provider reads no config file in a test host, so the
+        ' addresses a host's config gives fenreNor are set here.
+        For Each Feld As String() In {({"OPS_BasicURL_Anonymous", Basis}), ({"OPS_BasicURL_Registered", Basis & "3.1/"}), ({"OPS_URL_Authentication", Basis & "3.1/auth/accesstoken"})}
+            GetType(fenreNor.Settings).GetField(Feld(0), BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).SetValue(Nothing, Feld(1))
+        Next
+        Environment.SetEnvironmentVariable("temp", NeuerOrdner())
+        Dim Exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OPSServer.exe")
+        gServer = Process.Start(New ProcessStartInfo("mono", """" & Exe & """ 8740 " & Key & " " & Secret & " " & String.Join(" ", Optionen)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        gServer.StandardOutput.ReadLine()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() OpsBeenden()
+    End Sub
+
+    Public Sub OpsBeenden()
+        If gServer IsNot Nothing AndAlso Not gServer.HasExited Then
+            gServer.Kill()
+            gServer.WaitForExit()
+        End If
+    End Sub
+
+    ''' <summary>Loads a patent's documents through the TaskManager as the program does.</summary>
+    Public Function PatentLaden(ByVal Nummer As String, Optional ByVal mitFamilie As Boolean = False) As Tuple(Of fenreNor.Patent, fenreNor.OPSWebServices.OPS_Fehler)
+        Dim p As New fenreNor.Patent(Nummer)
+        Dim Fehler As fenreNor.OPSWebServices.OPS_Fehler? = Nothing
+        p.LadeDokumenteStart(mitFamilie, False, Nothing, Sub(x, f) Fehler = f)
+        Assert.True(Warte(Function() Fehler.HasValue))
+        Return Tuple.Create(p, Fehler.Value)
+    End Function
+
+End Module

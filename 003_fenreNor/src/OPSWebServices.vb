@@ -879,10 +879,14 @@ weiter:
             REST_Request_Core.ResponseHeader = New OPSResponseHeader(ex)
         Finally
             If Not response Is Nothing Then response.Close()
+            ' Without a response, e.g. when a stopped download aborts this thread, the request would
+            ' keep its connection, and later requests to the host would wait for it until they time out.
+            If response Is Nothing Then wRequest.Abort()
 
             ' Runs for success and failure alike, so every request's header is reported to
             ' TaskManager.
             TaskManager.OPSSystemStateHinzu(REST_Request_Core.ResponseHeader)
+            Debugging.DebugSendMessage(wRequest.RequestUri.ToString & " -> " & REST_Request_Core.ResponseHeader.StatusCode.ToString)
         End Try
     End Function
 

@@ -4,8 +4,8 @@ Public Class Settings
 #End Region
 
 #Region "Public Constants"
-   Private Shared ReadOnly OPS_BasicURL_Anonymous As String = "https://ops.epo.org/"
-   Private Shared ReadOnly OPS_BasicURL_Registered As String = "https://ops.epo.org/3.1/"
+   Private Shared ReadOnly OPS_BasicURL_Anonymous As String = My.MySettings.Default.OPS_BasicURL_Anonymous
+   Private Shared ReadOnly OPS_BasicURL_Registered As String = My.MySettings.Default.OPS_BasicURL_Registered
    Public Shared ReadOnly OPS_URL_Authentication As String = OPS_BasicURL_Registered & "auth/accesstoken"
 #End Region
 

@@ -97,10 +97,9 @@ Friend Class Threadverwaltung
         Dim I As Integer
         ' Iterates backwards so RemoveAt does not shift entries not yet checked.
         For I = gArrThreadsRunning.Count - 1 To 0 Step -1
-            If CType(gArrThreadsRunning(I), System.Threading.Thread).ThreadState = Threading.ThreadState.Stopped Or _
-               CType(gArrThreadsRunning(I), System.Threading.Thread).ThreadState = Threading.ThreadState.Aborted Or _
-               CType(gArrThreadsRunning(I), System.Threading.Thread).ThreadState = Threading.ThreadState.AbortRequested Or _
-               CType(gArrThreadsRunning(I), System.Threading.Thread).ThreadState = Threading.ThreadState.StopRequested Then
+            ' ThreadState is a set of flags, e.g. Stopped together with AbortRequested after an abort.
+            If (CType(gArrThreadsRunning(I), System.Threading.Thread).ThreadState And (Threading.ThreadState.Stopped Or _
+               Threading.ThreadState.Aborted Or Threading.ThreadState.AbortRequested Or Threading.ThreadState.StopRequested)) <> 0 Then
                 gArrThreadsRunning.RemoveAt(I)
             End If
         Next

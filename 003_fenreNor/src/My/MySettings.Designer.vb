@@ -43,5 +43,23 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://ops.epo.org/")> _
+        Public ReadOnly Property OPS_BasicURL_Anonymous() As String
+            Get
+                Return CType(Me("OPS_BasicURL_Anonymous"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://ops.epo.org/3.1/")> _
+        Public ReadOnly Property OPS_BasicURL_Registered() As String
+            Get
+                Return CType(Me("OPS_BasicURL_Registered"), String)
+            End Get
+        End Property
     End Class
 End Namespace
