@@ -139,3 +139,65 @@ Friend Module OpsHilfen
     End Function
 
 End Module
+
+''' <summary>
+''' The main window as the program opens it, against the OPS stand-in, with its status line kept.
+''' </summary>
+Friend Class Hauptfenster
+    Implements IDisposable
+
+    Public ReadOnly f As New zalteTia.fHaupt
+    Public ReadOnly Statuszeilen As New List(Of String)
+    Public ReadOnly Download As String = NeuerOrdner()
+
+    Public Sub New(ParamArray Optionen() As String)
+        OpsStarten(Optionen)
+        NeuesAppData()
+        AddHandler f.tsslStatus.TextChanged, Sub() Statuszeilen.Add(f.tsslStatus.Text)
+        f.Show()
+        f.tbDownloadOrdner.Text = Download
+        ' The update check at start reports into the status line too; it is over before a test begins.
+        Assert.True(Warte(Function() Statuszeilen.Count > 0 AndAlso Statuszeilen.Last <> "Checking for updates..."))
+    End Sub
+
+    Public ReadOnly Property Tree As zalteTia.Tree
+        Get
+            Return f.Tree
+        End Get
+    End Property
+
+    ''' <summary>Adds the numbers as a folder through the window and waits until the tree has them.</summary>
+    Public Sub Hinzufuegen(ByVal Ordner As String, ByVal Familie As Boolean, ParamArray Nummern() As String)
+        f.tbNummern.Text = String.Join(vbCrLf, Nummern)
+        f.tbOrdnername.Text = Ordner
+        f.cbFamilie.Checked = Familie
+        f.bnAdd.PerformClick()
+        Assert.True(Warte(Function() f.bnAdd.Enabled))
+    End Sub
+
+    Public Function Knoten(ParamArray Pfad() As Integer) As TreeNode
+        Dim n As TreeNode = Tree.tv.Nodes(Pfad(0))
+        For Each i As Integer In Pfad.Skip(1)
+            n = n.Nodes(i)
+        Next
+        Return n
+    End Function
+
+    Public Sub Waehlen(ParamArray Pfad() As Integer)
+        Tree.tv.SelectedNode = Knoten(Pfad)
+    End Sub
+
+    ''' <summary>Opens the tree's context menu as a right click would, so its items are set up.</summary>
+    Public Sub Kontextmenue()
+        Tree.cm.Show(Tree, Point.Empty)
+        Application.DoEvents()
+        Tree.cm.Close()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        f.Close()
+        f.Dispose()
+        fenreNor.PDF.AlleDownloadsStoppen()
+        OpsBeenden()
+    End Sub
+End Class

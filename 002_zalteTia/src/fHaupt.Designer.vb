@@ -99,6 +99,7 @@ Partial Class fHaupt
         '
         Me.tbNummern.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.tbNummern.Location = New System.Drawing.Point(496, 50)
+        Me.tbNummern.AcceptsReturn = True
         Me.tbNummern.Multiline = True
         Me.tbNummern.Name = "tbNummern"
         Me.tbNummern.ScrollBars = System.Windows.Forms.ScrollBars.Vertical

@@ -267,6 +267,7 @@ Module OPSServer
             For Each p As XElement In gDaten.Elements("publikation")
                 For Each b As XElement In p.Elements("bild")
                     If Bildlink(p, b) & ".pdf" = Anfrage And Seite >= 1 And Seite <= CInt(b.@seiten) Then
+                        If b.@defekt = CStr(Seite) Then Return New Antwort With {.Typ = "application/pdf", .Inhalt = Encoding.ASCII.GetBytes("%PDF-1.4 damaged")}
                         Return New Antwort With {.Typ = "application/pdf", .Inhalt = SeitenPDF(Seite)}
                     End If
                 Next
