@@ -17,7 +17,7 @@ case "$1" in
     cp stubs/updates/version.xml out/updates/
     # The update source, the web service and the OPS service point at this machine.
     sed -e "s#https://www.belremex.com/updates/zalteTia/#file://$PWD/out/updates/#" \
-        -e "s#http://www.belremex.com/pfpWebServices/#http://127.0.0.1:8731/pfpWebServices/#" \
+        -e "s#http://www.belremex.com/pfpWebServices/#http://127.0.0.1:8730/pfpWebServices/#" \
         -e "s#https://ops.epo.org/#http://127.0.0.1:8730/#" \
         002_zalteTia/src/App.config > out/zalteTia/zalteTia.exe.config
     mono out/ops/OPSServer.exe 8730 ixvorix-key ixvorix-secret &

@@ -3,11 +3,18 @@ Imports zalteTia
 
 ''' <summary>The update dialog against the update source that the tests' config names.</summary>
 Public Class FUpdateNowTests
+    Implements IDisposable
+
 
     Private ReadOnly gAppDir As String = NeuesAppData()
 
     Public Sub New()
-        If Directory.Exists(UpdateQuelle) Then Directory.Delete(UpdateQuelle, True)
+        UpdateQuelleLeeren()
+    End Sub
+
+    ''' <summary>A FIFO left behind would hold every later reader of the update source.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UpdateQuelleLeeren()
     End Sub
 
     ''' <summary>A FIFO holds whoever reads the file until the test writes into it.</summary>
@@ -33,13 +40,25 @@ Public Class FUpdateNowTests
     <Fact>
     Public Sub Update_LadenUndInstallierenStartetSetup()
         UpdateQuelleFuellen("99.0")
-        Using f As New fUpdateNow
-            f.Show()
-            Assert.True(Warte(Function() f.pUpdateAvailable.Visible))
-            f.bnDownloadInstall.PerformClick()
-            Assert.True(Warte(Function() f.pDownloadComplete.Visible))
-            f.bnInstall.PerformClick()
-        End Using
+        ' Installing ends the application's message loop, so the dialog gets a thread of its own.
+        Dim Fehler As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Using f As New fUpdateNow
+                                                  f.Show()
+                                                  Assert.True(Warte(Function() f.pUpdateAvailable.Visible))
+                                                  f.bnDownloadInstall.PerformClick()
+                                                  Assert.True(Warte(Function() f.pDownloadComplete.Visible))
+                                                  f.bnInstall.PerformClick()
+                                              End Using
+                                          Catch ex As Exception
+                                              Fehler = ex
+                                          End Try
+                                      End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        Assert.Null(Fehler)
         Assert.True(Warte(Function() File.Exists(Path.Combine(gAppDir, "update", "setup.log"))))
     End Sub
 
@@ -52,7 +71,7 @@ Public Class FUpdateNowTests
             Assert.True(f.pChecking.Visible)
             f.bnStopChecking.PerformClick()
             Assert.True(f.pDefault.Visible And Not f.pChecking.Visible)
-            Bash("echo '<update version=""99.0"" mandatory=""false"" file=""setup.exe"" />' > " & Version)
+            FifoSchreiben(Version, "<update version=""99.0"" mandatory=""false"" file=""setup.exe"" />")
             Threading.Thread.Sleep(500)
             Application.DoEvents()
             Assert.True(f.pDefault.Visible)
@@ -66,7 +85,7 @@ Public Class FUpdateNowTests
             Assert.True(f.pDownloading.Visible)
             f.bnStopDownloading.PerformClick()
             Assert.True(f.pUpdateAvailable.Visible And Not f.pDownloading.Visible)
-            Bash("echo setup > " & Setup)
+            FifoSchreiben(Setup, "setup")
             Threading.Thread.Sleep(500)
             Application.DoEvents()
             Assert.True(f.pUpdateAvailable.Visible)
@@ -83,7 +102,7 @@ Public Class FUpdateNowTests
             Dim f As New fUpdateNow
             f.Show()
             f.Close()
-            Bash("echo '<update version=""0.0"" mandatory=""false"" file=""setup.exe"" />' > " & Version)
+            FifoSchreiben(Version, "<update version=""0.0"" mandatory=""false"" file=""setup.exe"" />")
             Threading.Thread.Sleep(500)
             Application.DoEvents()
             Assert.Empty(Box.Texte)

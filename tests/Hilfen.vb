@@ -52,14 +52,28 @@ Friend Module Hilfen
         Return Pfad
     End Function
 
+    Private Function BashStarten(ByVal Befehl As String) As Process
+        Return Process.Start(New ProcessStartInfo("bash", "-c """ & Befehl.Replace("""", "\""") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    End Function
+
     Public Function Bash(ByVal Befehl As String) As String
-        Dim psi As New ProcessStartInfo("bash", "-c """ & Befehl.Replace("""", "\""") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p As Process = Process.Start(psi)
+        Using p As Process = BashStarten(Befehl)
             Dim Ausgabe As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
             Return Ausgabe
         End Using
     End Function
+
+    ''' <summary>
+    ''' Writes a line into a FIFO. The writer waits for its reader, and the reader may wait for this
+    ''' thread, so it keeps pumping messages meanwhile.
+    ''' </summary>
+    Public Sub FifoSchreiben(ByVal Pfad As String, ByVal Text As String)
+        Using p As Process = BashStarten("echo '" & Text & "' > " & Pfad)
+            If Not Warte(Function() p.HasExited, 10) Then p.Kill()
+            Assert.True(p.HasExited AndAlso p.ExitCode = 0)
+        End Using
+    End Sub
 
 End Module
 
@@ -84,8 +98,13 @@ Friend Module ZalteTiaHilfen
         GetType(zalteTia.UserSettings).GetField("gGeladen", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
     End Sub
 
+    Public Sub UpdateQuelleLeeren()
+        If Directory.Exists(UpdateQuelle) Then Directory.Delete(UpdateQuelle, True)
+    End Sub
+
     ''' <summary>Writes the update source's version file next to the stand-in setup.</summary>
     Public Sub UpdateQuelleFuellen(ByVal Version As String, Optional ByVal Pflicht As Boolean = False)
+        UpdateQuelleLeeren()
         Directory.CreateDirectory(UpdateQuelle)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "setup.exe"), Path.Combine(UpdateQuelle, "setup.exe"), True)
         File.WriteAllText(Path.Combine(UpdateQuelle, "version.xml"), "<update version=""" & Version & """ mandatory=""" & Pflicht.ToString.ToLower & """ file=""setup.exe"" />")

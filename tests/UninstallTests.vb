@@ -6,7 +6,7 @@ Imports System.IO
 ''' </summary>
 Public Class UninstallTests
 
-    Private Shared ReadOnly Gebaut As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "uninstall", "Uninstall.exe")
+    Private Shared ReadOnly Gebaut As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "start", "Uninstall.exe")
     Private ReadOnly gHome As String = NeuerOrdner()
     Private ReadOnly gAppDir As String
     Private ReadOnly gLink As String
@@ -35,6 +35,8 @@ Public Class UninstallTests
     End Sub
 
     Private Function Bedienen(ByVal Ja As Boolean) As List(Of String)
+        ' Loaded from anywhere else, the window would restart the program from the temp folder.
+        Assert.Equal(Path.GetTempPath() & "Uninstall.exe", GetType(Uninstall.fHaupt).Assembly.Location)
         Using Box As New MsgBoxHelfer, f As New Uninstall.fHaupt
             f.Show()
             If Ja Then f.AcceptButton.PerformClick() Else f.CancelButton.PerformClick()

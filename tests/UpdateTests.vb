@@ -6,12 +6,19 @@ Imports Status = zalteTia.UpdateAndLicenceChecker.enumUpdateStatus
 ''' UpdateAndLicenceChecker against the update source that the tests' config names.
 ''' </summary>
 Public Class UpdateTests
+    Implements IDisposable
+
 
     Private ReadOnly gAppDir As String = NeuesAppData()
     Private ReadOnly gStatus As New List(Of Status)
 
     Public Sub New()
-        If Directory.Exists(UpdateQuelle) Then Directory.Delete(UpdateQuelle, True)
+        UpdateQuelleLeeren()
+    End Sub
+
+    ''' <summary>A FIFO left behind would hold every later reader of the update source.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UpdateQuelleLeeren()
     End Sub
 
     Private Function Pruefen(ByVal Aktion As UpdateAndLicenceChecker.enumUpdateActions, ByVal Ende As Status) As Status()
@@ -62,7 +69,7 @@ Public Class UpdateTests
         c.Go(UpdateAndLicenceChecker.enumUpdateActions.CheckAndDownload)
         c.StopUpdating()
         Assert.Equal(Status.CheckStopped, c.UpdateStatus)
-        Bash("echo '<update version=""99.0"" mandatory=""false"" file=""setup.exe"" />' > " & UpdateQuelle & "/version.xml")
+        FifoSchreiben(UpdateQuelle & "/version.xml", "<update version=""99.0"" mandatory=""false"" file=""setup.exe"" />")
         Threading.Thread.Sleep(1000)
         Assert.Equal(Status.CheckStopped, c.UpdateStatus)
         Assert.False(c.CallhomeResult.UpdateVorhanden)

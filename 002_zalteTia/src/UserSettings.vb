@@ -43,7 +43,7 @@ Public Class UserSettings
     End Sub
 
     Private Shared Function Datei() As String
-        Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "belremex", "belremex ixvorix", "UserSettings.xml")
+        Return Path.Combine(AppDatenVerzeichnis(), "UserSettings.xml")
     End Function
 
 End Class

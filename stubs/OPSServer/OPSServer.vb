@@ -1,10 +1,13 @@
-' Stand-in for the patent office's OPS REST service, which can't be had here. It answers from its data
-' file (Publikationen.xml) and the request: access tokens, full-cycle, images inquiries, families and
-' one-page PDFs (shapes only), with throttling and quota headers worked out from the requests it saw.
+' Stand-in for the patent office's OPS REST service and for the maker's pfp web service, which can't
+' be had here. It answers from its data file (Publikationen.xml) and the request: access tokens,
+' full-cycle, images inquiries, families and one-page PDFs (shapes only), with throttling and quota
+' headers worked out from the requests it saw; and pfpBasicRequest / pfpAdministration as SOAP 1.1 at
+' /pfpWebServices/Service.asmx.
 ' Start: OPSServer.exe <port> <consumer key> <consumer secret> [name=value ...]
 Imports System.IO
 Imports System.Net
 Imports System.Text
+Imports System.Text.RegularExpressions
 Imports System.Threading
 Imports System.Xml.Linq
 Imports PdfSharp.Drawing
@@ -48,6 +51,7 @@ Module OPSServer
         Next
         Dim Listener As New HttpListener
         Listener.Prefixes.Add("http://127.0.0.1:" & Args(0) & "/")
+        Listener.Prefixes.Add("http://localhost:" & Args(0) & "/")
         Listener.Start()
         Console.WriteLine("OPS stand-in listening on http://127.0.0.1:" & Args(0) & "/")
         Do
@@ -66,6 +70,8 @@ Module OPSServer
         Try
             If Pfad = "/auth/accesstoken" And Registriert And ctx.Request.HttpMethod = "POST" Then
                 a = Token(ctx.Request)
+            ElseIf Pfad = "/pfpWebServices/Service.asmx" And ctx.Request.HttpMethod = "POST" Then
+                a = Soap(ctx.Request)
             ElseIf Not Pfad.StartsWith("/rest-services/") Then
                 a = Fehler(404, "SERVER.EntityNotFound", "No such service")
             Else
@@ -212,8 +218,10 @@ Module OPSServer
 #End Region
 
 #Region "Data"
-    Private Function Publikationen(ByVal Epodoc As String) As List(Of XElement)
-        Return gDaten.Elements("publikation").Where(Function(p) p.@land & p.@nummer = Epodoc).ToList()
+    ''' <summary>The publications a number names: epodoc "EP1000000" or docdb "EP.1000000.A1".</summary>
+    Private Function Publikationen(ByVal Format As String, ByVal Nummer As String) As List(Of XElement)
+        Return gDaten.Elements("publikation").Where(Function(p) (Format = "epodoc" AndAlso p.@land & p.@nummer = Nummer) OrElse
+            (Format = "docdb" AndAlso (p.@land & "." & p.@nummer & "." & p.@art = Nummer OrElse p.@land & "." & p.@nummer = Nummer))).ToList()
     End Function
 
     Private Function Dokumentenkennung(ByVal Land As String, ByVal Nummer As String, ByVal Art As String, ByVal Datum As String) As XElement()
@@ -239,8 +247,8 @@ Module OPSServer
 
     Private Function Inhalt(ByVal Anfrage As String, ByVal Bereich As String) As Antwort
         Dim Teile() As String = Anfrage.Split("/"c)
-        If Anfrage.StartsWith("published-data/publication/epodoc/") And Teile.Length = 5 Then
-            Dim Pubs As List(Of XElement) = Publikationen(Teile(3))
+        If Anfrage.StartsWith("published-data/publication/") And Teile.Length = 5 Then
+            Dim Pubs As List(Of XElement) = Publikationen(Teile(2), Teile(3))
             If Pubs.Count = 0 Then Return Fehler(404, "SERVER.EntityNotFound", "No results found")
             If Teile(4) = "full-cycle" Then
                 Return Weltdaten(New XElement(nsEX + "exchange-documents",
@@ -256,25 +264,32 @@ Module OPSServer
                             New XAttribute("desc", "FullDocument"), New XAttribute("link", Bildlink(p, b)),
                             b.Elements("teil").Select(Function(t) New XElement(nsOPS + "document-section", New XAttribute("name", t.@name), New XAttribute("start-page", t.@seite)))))))))
             End If
-        ElseIf Anfrage.StartsWith("family/publication/epodoc/") And Teile.Length = 4 Then
-            Dim Pubs As List(Of XElement) = Publikationen(Teile(3))
+        ElseIf Anfrage.StartsWith("family/publication/") And Teile.Length = 4 Then
+            Dim Pubs As List(Of XElement) = Publikationen(Teile(2), Teile(3))
             If Pubs.Count = 0 Then Return Fehler(404, "SERVER.EntityNotFound", "No results found")
             Dim Familie As String = Pubs(0).@familie
             Return Weltdaten(New XElement(nsOPS + "patent-family", New XAttribute("family-id", Familie),
                 gDaten.Elements("publikation").Where(Function(p) p.@familie = Familie).Select(Function(p) New XElement(nsOPS + "family-member", New XAttribute("family-id", Familie), Referenz(p)))))
         ElseIf Anfrage.StartsWith("published-data/images/") And Anfrage.EndsWith("/fullimage.pdf") Then
             Dim Seite As Integer = If(Bereich Is Nothing, 1, CInt(Bereich))
-            For Each p As XElement In gDaten.Elements("publikation")
-                For Each b As XElement In p.Elements("bild")
-                    If Bildlink(p, b) & ".pdf" = Anfrage And Seite >= 1 And Seite <= CInt(b.@seiten) Then
-                        If b.@defekt = CStr(Seite) Then Return New Antwort With {.Typ = "application/pdf", .Inhalt = Encoding.ASCII.GetBytes("%PDF-1.4 damaged")}
-                        Return New Antwort With {.Typ = "application/pdf", .Inhalt = SeitenPDF(Seite)}
-                    End If
-                Next
-            Next
-            Return Fehler(404, "SERVER.EntityNotFound", "No such page")
+            Dim Bild() As Byte = Seitenbild(Function(p, b) Bildlink(p, b) & ".pdf" = Anfrage, Seite)
+            If Bild Is Nothing Then Return Fehler(404, "SERVER.EntityNotFound", "No such page")
+            Return New Antwort With {.Typ = "application/pdf", .Inhalt = Bild}
         End If
         Return Fehler(404, "SERVER.EntityNotFound", "No such service")
+    End Function
+
+    ''' <summary>The page of the first image instance that fits, or Nothing.</summary>
+    Private Function Seitenbild(ByVal Passt As Func(Of XElement, XElement, Boolean), ByVal Seite As Integer) As Byte()
+        For Each p As XElement In gDaten.Elements("publikation")
+            For Each b As XElement In p.Elements("bild")
+                If Passt(p, b) And Seite >= 1 And Seite <= CInt(b.@seiten) Then
+                    If b.@defekt = CStr(Seite) Then Return Encoding.ASCII.GetBytes("%PDF-1.4 damaged")
+                    Return SeitenPDF(Seite)
+                End If
+            Next
+        Next
+        Return Nothing
     End Function
 
     ''' <summary>A one-page PDF that shows its page number as a row of squares.</summary>
@@ -291,6 +306,50 @@ Module OPSServer
             Dokument.Save(m, False)
             Return m.ToArray()
         End Using
+    End Function
+#End Region
+
+#Region "pfp web service"
+    Private ReadOnly nsSoap As XNamespace = "http://schemas.xmlsoap.org/soap/envelope/"
+    Private ReadOnly nsPfp As XNamespace = "http://belremex.com/pfpWebServices"
+
+    ''' <summary>
+    ''' pfpBasicRequest with DataXML &lt;page id="EP   0012345B1 I " number="2"/&gt; answers that page's PDF
+    ''' in base64; pfpAdministration "publications" lists the publications with images.
+    ''' </summary>
+    Private Function Soap(ByVal r As HttpListenerRequest) As Antwort
+        Dim Aufruf As XElement = XElement.Load(r.InputStream).Element(nsSoap + "Body").Elements.First
+        Dim Ergebnis As XElement
+        Dim TestMode As String = Aufruf.Element(nsPfp + "TestMode").Value
+        Dim Daten As String = Aufruf.Element(nsPfp + "DataXML").Value
+        If Aufruf.Name = nsPfp + "pfpBasicRequest" Then
+            Dim Seite As XElement = XElement.Parse(Daten)
+            Dim m As Match = Regex.Match(Seite.@id, "^\s*([A-Z]{2})\s*(\d+)\s*([A-Z]\d?)")
+            Dim Nummer As Integer
+            Dim Inhalt() As Byte = Nothing
+            If m.Success And Integer.TryParse(Seite.@number, Nummer) Then
+                Inhalt = Seitenbild(Function(p, b) If(b.@land, p.@land) = m.Groups(1).Value And If(b.@nummer, p.@nummer) = m.Groups(2).Value And If(b.@art, p.@art) = m.Groups(3).Value, Nummer)
+            End If
+            If Inhalt Is Nothing Then Return SoapFehler("No page " & Seite.@number & " for " & Seite.@id)
+            Ergebnis = New XElement("page", New XAttribute("id", Seite.@id), New XAttribute("number", Nummer), New XAttribute("client", Aufruf.Element(nsPfp + "ClientReleaseVersion").Value),
+                                    New XAttribute("testmode", TestMode), Convert.ToBase64String(Inhalt))
+        ElseIf Aufruf.Name = nsPfp + "pfpAdministration" AndAlso Aufruf.Element(nsPfp + "Funktion").Value = "publications" Then
+            Ergebnis = New XElement("publications", New XAttribute("testmode", TestMode),
+                                    gDaten.Elements("publikation").SelectMany(Function(p) p.Elements("bild").Select(Function(b) New XElement("publication",
+                                        New XAttribute("id", If(b.@land, p.@land) & " " & If(b.@nummer, p.@nummer) & If(b.@art, p.@art)), New XAttribute("pages", b.@seiten)))))
+        Else
+            Return SoapFehler("Unknown call " & Aufruf.Name.LocalName)
+        End If
+        Return SoapAntwort(200, New XElement(nsPfp + (Aufruf.Name.LocalName & "Response"), New XElement(nsPfp + (Aufruf.Name.LocalName & "Result"), Ergebnis.ToString)))
+    End Function
+
+    Private Function SoapFehler(ByVal Meldung As String) As Antwort
+        Return SoapAntwort(500, New XElement(nsSoap + "Fault", New XElement("faultcode", "soap:Client"), New XElement("faultstring", Meldung)))
+    End Function
+
+    Private Function SoapAntwort(ByVal Status As Integer, ByVal Inhalt As XElement) As Antwort
+        Dim Umschlag As New XElement(nsSoap + "Envelope", New XAttribute(XNamespace.Xmlns + "soap", nsSoap), New XElement(nsSoap + "Body", Inhalt))
+        Return New Antwort With {.Status = Status, .Typ = "text/xml; charset=utf-8", .Inhalt = Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?>" & Umschlag.ToString)}
     End Function
 #End Region
 

@@ -112,7 +112,7 @@ End Class
 Public Module Updates
 
     Friend Function UpdateQuelle() As String
-        Dim Quelle As String = ConfigurationManager.AppSettings("UpdateSource")
+        Dim Quelle As String = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None).AppSettings.Settings("UpdateSource").Value
         If Not Quelle.EndsWith("/") Then Quelle &= "/"
         Return Quelle
     End Function
