@@ -123,6 +123,10 @@ Friend Module OpsHilfen
     Public Const Basis As String = "http://127.0.0.1:8740/"
     Private gServer As Process
 
+    Sub New()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() OpsBeenden()
+    End Sub
+
     Public Sub OpsStarten(ParamArray Optionen() As String)
         OpsBeenden()
         Warte(Function() fenreNor.TaskManager.ThreadsRunning + fenreNor.TaskManager.ThreadsWaiting + fenreNor.TaskManager.ThreadsEntfernen = 0)
@@ -138,7 +142,6 @@ Friend Module OpsHilfen
         Dim Exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OPSServer.exe")
         gServer = Process.Start(New ProcessStartInfo("mono", """" & Exe & """ 8740 " & Key & " " & Secret & " " & String.Join(" ", Optionen)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         gServer.StandardOutput.ReadLine()
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() OpsBeenden()
     End Sub
 
     Public Sub OpsBeenden()
@@ -147,6 +150,18 @@ Friend Module OpsHilfen
             gServer.WaitForExit()
         End If
     End Sub
+
+    ''' <summary>Switches fenreNor's debug output on and keeps its messages (one a request).</summary>
+    Public Function DebugMitschreiben() As List(Of String)
+        Dim Meldungen As New List(Of String)
+        fenreNor.Debugging.DebugCallbackSub = Sub(ByRef t As String)
+                                                  SyncLock Meldungen
+                                                      Meldungen.Add(t)
+                                                  End SyncLock
+                                              End Sub
+        fenreNor.Debugging.Active = True
+        Return Meldungen
+    End Function
 
     ''' <summary>Loads a patent's documents through the TaskManager as the program does.</summary>
     Public Function PatentLaden(ByVal Nummer As String, Optional ByVal mitFamilie As Boolean = False) As Tuple(Of fenreNor.Patent, fenreNor.OPSWebServices.OPS_Fehler)

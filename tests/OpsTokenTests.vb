@@ -5,16 +5,11 @@ Imports Code = fenreNor.OPSResponseHeader.enumStatusCode
 Public Class OpsTokenTests
     Implements IDisposable
 
-    Private ReadOnly gAnfragen As New List(Of String)
+    Private gAnfragen As List(Of String)
 
     Private Sub Starten(ParamArray Optionen() As String)
         OpsStarten(Optionen)
-        Debugging.DebugCallbackSub = Sub(ByRef t As String)
-                                         SyncLock gAnfragen
-                                             gAnfragen.Add(t)
-                                         End SyncLock
-                                     End Sub
-        Debugging.Active = True
+        gAnfragen = DebugMitschreiben()
     End Sub
 
     Private Function Anzahl(ByVal Teil As String) As Integer

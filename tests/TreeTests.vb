@@ -93,14 +93,8 @@ Public Class TreeTests
 
     <Fact>
     Public Sub Familie_ZuOrdnerNurFuerNichtGeladene_ZuPublikationUndDokument()
-        Dim Anfragen As New List(Of String)
         Using h As New Hauptfenster
-            Debugging.DebugCallbackSub = Sub(ByRef t As String)
-                                             SyncLock Anfragen
-                                                 Anfragen.Add(t)
-                                             End SyncLock
-                                         End Sub
-            Debugging.Active = True
+            Dim Anfragen As List(Of String) = DebugMitschreiben()
             Try
                 h.Hinzufuegen("A", True, "EP1000000")
                 h.Hinzufuegen("A", False, "US6000000")

@@ -170,19 +170,22 @@ Partial Public Class fDebug
 #End Region
 
 #Region "Settings, Dateien, Authorisierung"
+    ''' <summary>
+    ''' False, after a message, when the box holds no number.
+    ''' </summary>
+    Private Function IstZahl(ByVal Feld As TextBox) As Boolean
+        If IsNumeric(Feld.Text) Then Return True
+        MsgBox("Please enter a number.", MsgBoxStyle.Exclamation, Me.Text)
+        Return False
+    End Function
+
     Private Sub bnMaxVerbindungenSetzen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bnMaxVerbindungenSetzen.Click
-        If Not IsNumeric(tbMaxVerbindungen.Text) Then
-            MsgBox("Please enter a number.", MsgBoxStyle.Exclamation, Me.Text)
-            Exit Sub
-        End If
+        If Not IstZahl(tbMaxVerbindungen) Then Exit Sub
         Settings.VeryMaxParallelInternetConnections = CInt(tbMaxVerbindungen.Text)
     End Sub
 
     Private Sub bnTimeoutAllgemein_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bnTimeoutAllgemein.Click
-        If Not IsNumeric(tbTimeoutAllgemein.Text) Then
-            MsgBox("Please enter a number.", MsgBoxStyle.Exclamation, Me.Text)
-            Exit Sub
-        End If
+        If Not IstZahl(tbTimeoutAllgemein) Then Exit Sub
         Settings.OPS_Timeout = CInt(tbTimeoutAllgemein.Text)
     End Sub
 
@@ -250,10 +253,7 @@ Partial Public Class fDebug
     End Sub
 
     Private Sub bnDivReq_Start_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bnDivReq_Start.Click
-        If Not IsNumeric(tbDivReq_Timeout.Text) Then
-            MsgBox("Please enter a number.", MsgBoxStyle.Exclamation, Me.Text)
-            Exit Sub
-        End If
+        If Not IstZahl(tbDivReq_Timeout) Then Exit Sub
         Dim Land As String = If(cbDivReq_countrySpecified.Checked, CStr(cbDivReq_countryType.SelectedItem), "")
         Dim Nummer As String
         Select Case CStr(cbDivReq_dataformat.SelectedItem)
@@ -307,10 +307,7 @@ Partial Public Class fDebug
     Private Function PDFStarten(ByVal ID As TextBox, ByVal Seiten As TextBox, ByVal Datei As TextBox, ByVal Status As Label, ByVal Fehler As Label) As PDF.PDF_Dokument
         Status.Text = "-"
         Fehler.Text = "-"
-        If Not IsNumeric(Seiten.Text) Then
-            MsgBox("Please enter a number.", MsgBoxStyle.Exclamation, Me.Text)
-            Return Nothing
-        End If
+        If Not IstZahl(Seiten) Then Return Nothing
         Dim pdf As New PDF.PDF_Dokument(ID.Text.Trim, 1, CInt(Seiten.Text), Datei.Text, Sub(m, p) PDFMeldung(m, p, Status, Fehler), Nothing)
         pdf.StartDownload()
         Return pdf
