@@ -38,28 +38,16 @@ Public Class FUpdateNowTests
     End Sub
 
     <Fact>
-    Public Sub Update_LadenUndInstallierenStartetSetup()
+    Public Sub Update_LadenBisZumInstallieren()
         UpdateQuelleFuellen("99.0")
-        ' Installing ends the application's message loop, so the dialog gets a thread of its own.
-        Dim Fehler As Exception = Nothing
-        Dim t As New Threading.Thread(Sub()
-                                          Try
-                                              Using f As New fUpdateNow
-                                                  f.Show()
-                                                  Assert.True(Warte(Function() f.pUpdateAvailable.Visible))
-                                                  f.bnDownloadInstall.PerformClick()
-                                                  Assert.True(Warte(Function() f.pDownloadComplete.Visible))
-                                                  f.bnInstall.PerformClick()
-                                              End Using
-                                          Catch ex As Exception
-                                              Fehler = ex
-                                          End Try
-                                      End Sub)
-        t.SetApartmentState(Threading.ApartmentState.STA)
-        t.Start()
-        t.Join()
-        Assert.Null(Fehler)
-        Assert.True(Warte(Function() File.Exists(Path.Combine(gAppDir, "update", "setup.log"))))
+        ' Installing ends the process; the start test with a waiting update covers the setup's start.
+        Using f As New fUpdateNow
+            f.Show()
+            Assert.True(Warte(Function() f.pUpdateAvailable.Visible))
+            f.bnDownloadInstall.PerformClick()
+            Assert.True(Warte(Function() f.pDownloadComplete.Visible))
+            Assert.True(File.Exists(Path.Combine(gAppDir, "update", "setup.exe")))
+        End Using
     End Sub
 
     <Fact>

@@ -61,14 +61,21 @@ Public Class HauptfensterTests
     End Sub
 
     <Fact>
-    Public Sub Download_OhneBilder_Meldung()
+    Public Sub Download_OhneBilderOderGewaehlteTeile_Meldung()
         Using h As New Hauptfenster, Box As New MsgBoxHelfer
-            h.Hinzufuegen("A", False, "EP0012345")
+            h.Hinzufuegen("A", True, "EP0012345")
             h.Waehlen(0, 0, 0)
             h.Kontextmenue()
             Assert.True(h.Tree.cmPDFDownloadStart.Enabled)
             h.Tree.cmPDFDownloadStart.PerformClick()
-            Assert.Equal({"There is nothing to download for EP 0012345A1."}, Box.Texte)
+            ' The family's B1 has no drawings.
+            h.f.DokumentteileCombo.DokTeile = Dokumentteile.e_Dokumentteile.Drawings
+            h.Waehlen(0, 0, 1)
+            Dim d As Patent.Dokument = h.Tree.GetSelectedNode.Dokument
+            Assert.True(Warte(Function() d.DetailStatus = Patent.Dokument.DocumentDetailStatus.retrieved))
+            h.Tree.cmPDFDownloadStart.PerformClick()
+            Assert.Equal({"There is nothing to download for EP 0012345A1.", "There is nothing to download for EP 0012345B1."}, Box.Texte)
+            Assert.Equal(0, d.Dateien.Count)
         End Using
     End Sub
 
@@ -83,6 +90,7 @@ Public Class HauptfensterTests
             Assert.False(h.Tree.cmPDFDownloadStart.Enabled)
             Dim d As Patent.Dokument = CType(Us.Tag, Tree.structNodeInfo).Dokument
             Assert.True(Warte(Function() d.DetailStatus = Patent.Dokument.DocumentDetailStatus.retrieved))
+            Assert.True(Warte(Function() h.f.tsslStatus.Text = "US 6000000A - 3 pages - Bibliography, Description, Claims"))
             h.Kontextmenue()
             Assert.True(h.Tree.cmPDFDownloadStart.Enabled)
         End Using

@@ -118,6 +118,7 @@ Public Class fHaupt
 
     Private Sub DetailsGeladen(ByVal Dokument As Patent.Dokument, ByVal Fehler As OPSWebServices.OPS_Fehler)
         Tree.AktualisiereTreeDokument(Dokument)
+        Me.BeginInvoke(New MethodInvoker(Sub() If Tree.GetSelectedNode().Dokument Is Dokument Then Status(DokumentText(Dokument))))
     End Sub
 #End Region
 
@@ -149,7 +150,7 @@ Public Class fHaupt
                 Ordner = Path.Combine(Ordner, Dokument.Patent.Patentnummer)
         End Select
         Directory.CreateDirectory(Ordner)
-        If Dokument.DateiHerunterladen(DokumentteileCombo.DokTeile, Ordner, AddressOf DateiGeladen) = -1 Then
+        If (DokumentteileCombo.DokTeile And Dokument.GetDokumentteile()) = 0 OrElse Dokument.DateiHerunterladen(DokumentteileCombo.DokTeile, Ordner, AddressOf DateiGeladen) = -1 Then
             MsgBox("There is nothing to download for " & Dokument.GetDokNumberFormatiert() & ".", MsgBoxStyle.Information, Application.ProductName)
         End If
         Tree.AktualisiereTreeDokument(Dokument)

@@ -141,7 +141,11 @@ Public Module Updates
             If ShowMessages Then MsgBox("The update could not be installed:" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, "Updates")
             Return False
         End Try
-        If ExitApplication Then System.Windows.Forms.Application.Exit()
+        If ExitApplication Then
+            System.Windows.Forms.Application.Exit()
+            ' Under Mono, Exit from within a dialog leaves the main form's message loop running.
+            Environment.Exit(0)
+        End If
         Return True
     End Function
 
