@@ -878,10 +878,13 @@ weiter:
             'aber z.Zt. die Fehlerdatei des OPS-Servers nicht erreichbar ist, sodass ein Fehler beim Abholen des Errorcodes passiert
             REST_Request_Core.ResponseHeader = New OPSResponseHeader(ex)
         Finally
-            If Not response Is Nothing Then response.Close()
-            ' Without a response, e.g. when a stopped download aborts this thread, the request would
-            ' keep its connection, and later requests to the host would wait for it until they time out.
-            If response Is Nothing Then wRequest.Abort()
+            If Not response Is Nothing Then
+                response.Close()
+            Else
+                ' Without a response, e.g. when a stopped download aborts this thread, the request would
+                ' keep its connection, and later requests to the host would wait for it until they time out.
+                wRequest.Abort()
+            End If
 
             ' Runs for success and failure alike, so every request's header is reported to
             ' TaskManager.
