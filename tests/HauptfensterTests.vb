@@ -85,9 +85,13 @@ Public Class HauptfensterTests
             h.Hinzufuegen("A", True, "WO9900001")
             Dim Us As TreeNode = h.Knoten(0, 0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "US 6000000A")
             Assert.Equal(Color.Blue, Us.ForeColor)
+            ' No connection until the menu has been looked at, so the details cannot come first.
+            TaskManager.gMaxVerbindungen = 0
             h.Tree.tv.SelectedNode = Us
             h.Kontextmenue()
             Assert.False(h.Tree.cmPDFDownloadStart.Enabled)
+            Assert.Equal("US 6000000A - details are being loaded", h.f.tsslStatus.Text)
+            fenreNor.Settings.VeryMaxParallelInternetConnections = 5
             Dim d As Patent.Dokument = CType(Us.Tag, Tree.structNodeInfo).Dokument
             Assert.True(Warte(Function() d.DetailStatus = Patent.Dokument.DocumentDetailStatus.retrieved))
             Assert.True(Warte(Function() h.f.tsslStatus.Text = "US 6000000A - 3 pages - Bibliography, Description, Claims"))
