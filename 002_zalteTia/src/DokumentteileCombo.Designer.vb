@@ -9,6 +9,9 @@ Partial Class DokumentteileCombo
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            ' The drop-down form and the timer are not in components; the form takes its panel along.
+            If disposing AndAlso gForm IsNot Nothing Then gForm.Dispose()
+            If disposing AndAlso gTimer IsNot Nothing Then gTimer.Dispose()
         Finally
             MyBase.Dispose(disposing)
         End Try

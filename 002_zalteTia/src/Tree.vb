@@ -140,6 +140,8 @@ Public Class Tree
     ''' </summary>
     Private Sub FamilyInquiryCallback(ByVal Patent As fenreNor.Patent, ByVal Fehler As fenreNor.OPSWebServices.OPS_Fehler)
         Dim lPatentNode As TreeNode = GetPatentNode(Patent)
+        ' The folder may have been removed while the family was loading.
+        If lPatentNode Is Nothing Then Return
         For lIndex2 As Integer = 0 To Patent.Dokumente.Count - 1
             If Patent.Dokumente(lIndex2).DocumentOf = fenreNor.Patent.Dokument.enumDocumentOf.Family Then
                 TreeAddDocumentNode(Patent.Dokumente(lIndex2), lPatentNode)
@@ -165,24 +167,28 @@ Public Class Tree
                 Exit For
             End If
         Next
-        Select Case Fehler
-            Case fenreNor.OPSWebServices.OPS_Fehler.Ambiguous
-            Case fenreNor.OPSWebServices.OPS_Fehler.OPS_ERROR
-                gAddBatchInfos(lAddBatchInfoIndex).Patent.Dokumente.Clear()
-                gAddBatchInfos(lAddBatchInfoIndex).Found = False
-                gAddBatchInfos(lAddBatchInfoIndex).Done = True
-            Case fenreNor.OPSWebServices.OPS_Fehler.OK
-                gAddBatchInfos(lAddBatchInfoIndex).Found = True
-                gAddBatchInfos(lAddBatchInfoIndex).Done = True
-        End Select
-
-        ' Example: 5 patents, 3 finished, raises BatchProgress(5, 3). The event is raised on the
-        ' callback's thread, so handlers touching controls must marshal.
+        ' Marking and counting happen under one lock, so of callbacks on several threads only the
+        ' one that marks the last entry sees every entry Done.
         Dim lAllDone As Boolean = True
-        For lIndex As Integer = 0 To gAddBatchInfos.Length - 1
-            If gAddBatchInfos(lIndex).Done Then lAnzNummernErledigt += 1
-            If Not gAddBatchInfos(lIndex).Done Then lAllDone = False
-        Next
+        SyncLock gAddBatchInfos
+            Select Case Fehler
+                Case fenreNor.OPSWebServices.OPS_Fehler.Ambiguous
+                Case fenreNor.OPSWebServices.OPS_Fehler.OPS_ERROR
+                    gAddBatchInfos(lAddBatchInfoIndex).Patent.Dokumente.Clear()
+                    gAddBatchInfos(lAddBatchInfoIndex).Found = False
+                    gAddBatchInfos(lAddBatchInfoIndex).Done = True
+                Case fenreNor.OPSWebServices.OPS_Fehler.OK
+                    gAddBatchInfos(lAddBatchInfoIndex).Found = True
+                    gAddBatchInfos(lAddBatchInfoIndex).Done = True
+            End Select
+
+            ' Example: 5 patents, 3 finished, raises BatchProgress(5, 3). The event is raised on the
+            ' callback's thread, so handlers touching controls must marshal.
+            For lIndex As Integer = 0 To gAddBatchInfos.Length - 1
+                If gAddBatchInfos(lIndex).Done Then lAnzNummernErledigt += 1
+                If Not gAddBatchInfos(lIndex).Done Then lAllDone = False
+            Next
+        End SyncLock
         RaiseEvent BatchProgress(gAddBatchInfos.Length, lAnzNummernErledigt)
 
         If Not lAllDone Then Return
@@ -795,7 +801,7 @@ Public Class Tree
                     Dim lTagBatch As Object = n.Nodes(lIndex1).Tag
                     Dim lNodeInfoBatch As structNodeInfo = CType(lTagBatch, structNodeInfo)
                     Dim lElemPatent As fenreNor.Patent = lNodeInfoBatch.Patent
-                    lLoadingFamily = lElemPatent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.Loading
+                    If lElemPatent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.Loading Then lLoadingFamily = True
                     For lIndex2 = 0 To lElemPatent.Dokumente.Count - 1
                         Dim lElemDocument As fenreNor.Patent.Dokument = lElemPatent.Dokumente(lIndex2)
                         If Not lElemDocument.Remarks = Nothing Then lDocumentRemarks = True
