@@ -67,10 +67,19 @@ Public Class OpsDokumenteTests
         Dim Details As OPSWebServices.OPS_Fehler? = Nothing
         us.LadeDokumenteDetails(Sub(d, f) Details = f, TaskManager.Priority.Hoch)
         Assert.True(Warte(Function() Details.HasValue))
+        Assert.Equal(OPSWebServices.OPS_Fehler.OK, Details.Value)
         Assert.Equal(Patent.Dokument.DocumentDetailStatus.retrieved, us.DetailStatus)
         Assert.Equal("published-data/images/US/6000000/A/fullimage", us.ImageLink)
         Assert.Equal(3, us.NumberOfPages)
         Assert.Equal(Teil.FullDocument Or Teil.Bibliographic Or Teil.Description Or Teil.Claims, us.GetDokumentteile())
+
+        ' Details the office has no images for come back as an error.
+        Dim Fehlt As New Patent("EP9999999")
+        Fehlt.Dokumente.Add(New Patent.Dokument With {.DocumentID_epodoc = "EP9999999"})
+        Details = Nothing
+        Fehlt(0).LadeDokumenteDetails(Sub(d, f) Details = f, TaskManager.Priority.Hoch)
+        Assert.True(Warte(Function() Details.HasValue))
+        Assert.Equal(OPSWebServices.OPS_Fehler.OPS_ERROR, Details.Value)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -38,9 +38,14 @@ Public Class OpsTokenTests
     End Sub
 
     <Fact>
-    Public Sub FalschesGeheimnis_UngueltigBisZurNeuenEingabe()
+    Public Sub ServerfehlerOderFalschesGeheimnis_KeinTokenBisZurNeuenEingabe()
         Starten()
-        Anmelden("falsch")
+        OpsBeenden()
+        Anmelden(Secret)
+        Assert.Null(OPSAccessTokenVerwaltung.EPOAccessToken)
+        Assert.False(OPSAccessTokenVerwaltung.CredentialsInvalid)
+        Starten()
+        OPSAccessTokenVerwaltung.EPOConsumerSecretKey = "falsch"
         Assert.Null(OPSAccessTokenVerwaltung.EPOAccessToken)
         Assert.True(OPSAccessTokenVerwaltung.CredentialsInvalid)
         Assert.Null(OPSAccessTokenVerwaltung.EPOAccessToken)

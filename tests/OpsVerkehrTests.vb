@@ -65,6 +65,17 @@ Public Class OpsVerkehrTests
     End Sub
 
     <Fact>
+    Public Sub MeistSchwarz_EineVerbindung()
+        OpsStarten("images=3")
+        For i As Integer = 1 To 11
+            Seite()
+        Next
+        ' One yellow and nine black among the last ten: only the green share of the last 20 counts.
+        Assert.Equal(90, Verkehr.ServicesState.Images.PercentageLast10Requests_Black)
+        Assert.Equal(1, TaskManager.gMaxVerbindungen)
+    End Sub
+
+    <Fact>
     Public Sub AnonymeMinutenquote_AbgewiesenMitPause()
         OpsStarten("anonymProMinute=3000")
         Dim h As OPSResponseHeader

@@ -24,11 +24,12 @@ Public Class OPSAccessTokenVerwaltung
             Return gEPOConsumerKey
         End Get
         Set(ByVal value As String)
-            ' A new key drops the cached token and clears the invalid flag, so the next read asks
-            ' the server again.
+            ' A new key drops the cached token and clears the invalid and technical-problem flags, so
+            ' the next read asks the server again.
             gEPOConsumerKey = value.Trim
             gEPOAccessToken = Nothing
             gCredentialsInvalid = False
+            gTechnicalProblem = False
         End Set
     End Property
     Public Shared Property EPOConsumerSecretKey() As String
@@ -40,6 +41,7 @@ Public Class OPSAccessTokenVerwaltung
             gEPOConsumerSecretKey = value.Trim
             gEPOAccessToken = Nothing
             gCredentialsInvalid = False
+            gTechnicalProblem = False
         End Set
     End Property
     Public Shared Property UseEPOCredentials() As Boolean
@@ -62,8 +64,8 @@ Public Class OPSAccessTokenVerwaltung
 
     Public Shared ReadOnly Property EPOAccessToken() As String
         Get
-            ' A cached token is returned before any flag is checked; after rejected credentials no
-            ' request is made until the key or secret is set again.
+            ' A cached token is returned before any flag is checked; after rejected credentials or a
+            ' technical problem no request is made until the key or secret is set again.
             If gUseEPOCredentials = False Then Return Nothing
             If gEPOAccessToken IsNot Nothing Then Return gEPOAccessToken
             If gCredentialsInvalid Then Return Nothing

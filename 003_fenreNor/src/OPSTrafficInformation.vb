@@ -262,13 +262,13 @@ Public Class OPSTrafficInformation
         ElseIf gServicesState.Images.PercentageLast20Requests_Black + gServicesState.Images.PercentageLast20Requests_green + gServicesState.Images.PercentageLast20Requests_Yellow + gServicesState.Images.PercentageLast20Requests_Red = 0 Then
             ' All last-20 percentages at 0 means no counted light in the window, so the full
             ' connection count is allowed. Otherwise the limit below is gVeryMaxVerbindungen
-            ' scaled by the green plus black percentage. For example, 5 / 100 × (60 + 0) = 3, and
+            ' scaled by the green percentage, and at least one. For example, 5 / 100 × 60 = 3, and
             ' CInt rounds 4.5 down to 4.
             TaskManager.gMaxVerbindungen = TaskManager.gVeryMaxVerbindungen
 
         Else
             ' Errechnen anhand der bislang angefragten und errechneten Prozenten:
-            TaskManager.gMaxVerbindungen = CInt((TaskManager.gVeryMaxVerbindungen / 100) * (gServicesState.Images.PercentageLast20Requests_Black + gServicesState.Images.PercentageLast20Requests_green))
+            TaskManager.gMaxVerbindungen = Math.Max(1, CInt((TaskManager.gVeryMaxVerbindungen / 100) * gServicesState.Images.PercentageLast20Requests_green))
 
         End If
 

@@ -519,16 +519,17 @@ Public Class OPSWebServices
 
     ''' <summary>
     ''' Image data is copied to every unretrieved matching document of Dok.Patent, not only to Dok.
-    ''' No callback is passed, so the caller cannot cancel repeated requests here.
+    ''' No callback is passed, so the caller cannot cancel repeated requests here. Returns the image
+    ''' request's error code, or OK when the details were already there.
     ''' </summary>
-    Public Shared Sub REST_Lade_PDF_Infos(ByRef Dok As Patent.Dokument)
+    Public Shared Function REST_Lade_PDF_Infos(ByRef Dok As Patent.Dokument) As OPS_Fehler
 
 
         Dim sDocNum As String
         Dim OPS_Output_Images As OPSWebServices.OPS_Output
 
 
-        If Dok.DetailStatus <> Patent.Dokument.DocumentDetailStatus.not_yet_retrieved Then Exit Sub
+        If Dok.DetailStatus <> Patent.Dokument.DocumentDetailStatus.not_yet_retrieved Then Exit Function
         sDocNum = Dok.DocumentID_epodoc
 
         OPS_Output_Images = REST_Request_Images(sDocNum)
@@ -540,7 +541,8 @@ Public Class OPSWebServices
 
         ' Set even when no images were found, so the request is not repeated for this document.
         Dok.DetailStatus = Patent.Dokument.DocumentDetailStatus.retrieved
-    End Sub
+        REST_Lade_PDF_Infos = OPS_Output_Images.Fehler
+    End Function
 
 
     Private Shared Function REST_Request_Family(SearchNumber As String,

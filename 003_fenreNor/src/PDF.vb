@@ -267,17 +267,17 @@ Public Class PDF
          Else
             If SeitenMeldung = MeldungDownloadSeite.ok Then
                Dim SeiteInfoNeu As strSeitenInfo
-               ' The counter rises before the completion check, so the merge runs inside the
-               ' callback of the last page to succeed.
-               gErledigteThreads += 1
                Dim a As Integer = FindeSeitenInfoIndexVonSeite(Seite)
                SeiteInfoNeu = CType(gArrSeiten(a), strSeitenInfo)
                SeiteInfoNeu.Dateiname = Datei
                gArrSeiten(a) = SeiteInfoNeu
+               ' The counter rises atomically once the page's file is recorded, so exactly the
+               ' callback of the last page to succeed sees the full count and merges.
+               Dim Erledigt As Integer = Threading.Interlocked.Increment(gErledigteThreads)
                ' Progress reporting and the merge both happen only when a callback delegate was
                ' given.
                If gCallback IsNot Nothing Then
-                  If gErledigteThreads = gSeiten.GetLength(0) Then
+                  If Erledigt = gSeiten.GetLength(0) Then
                      gCallback.Invoke(Meldung.AlleSeitenHeruntergeladen, Me)
                      gCallback.Invoke(Meldung.StarteMerging, Me)
                      Dim Seiten() As String

@@ -129,7 +129,7 @@ Public Class Patent
 
                         Do
                             tmpOutput = OPSWebServices.REST_Lade_Familiendokumente_zu_Patent(Me, Number, Nothing)
-                        Loop Until tmpOutput.Fehler = OPSWebServices.OPS_Fehler.OK Or tmpOutput.Fehler = OPSWebServices.OPS_Fehler.OPS_ERROR Or gLadeDokumenteStop = True
+                        Loop Until tmpOutput.Fehler = OPSWebServices.OPS_Fehler.OK Or tmpOutput.Fehler = OPSWebServices.OPS_Fehler.OPS_ERROR Or tmpOutput.Fehler = OPSWebServices.OPS_Fehler.Ambiguous Or gLadeDokumenteStop = True
                     Catch ex As Exception
                         tmpException = ex
                         tmpOutput.Fehler = OPSWebServices.OPS_Fehler.OPS_ERROR
@@ -445,7 +445,7 @@ Public Class Patent
             TaskManager.ThreadHinzu(tmpThread, Prioritaet)
         End Sub
         Public Function LadeDokumenteDetails() As OPSWebServices.OPS_Fehler
-            OPSWebServices.REST_Lade_PDF_Infos(Me)
+            Return OPSWebServices.REST_Lade_PDF_Infos(Me)
         End Function
         Private Sub LadeDokumenteDetailsThread()
             Dim tmpOPS_Fehler As OPSWebServices.OPS_Fehler
@@ -466,6 +466,9 @@ Public Class Patent
         Public Function DateiHerunterladen(ByVal Inhalt As Dokumentteile.e_Dokumentteile, ByVal Pfad As String, ByVal CallbackDelegate As DateiHerunterladenCallback) As Integer
             If gImageLink = Nothing Then Return -1
             If GetDatei(Inhalt) Is Nothing = False Then
+                For i As Integer = 0 To gObjDateien.Count - 1
+                    If gObjDateien.Item(i).Inhalt = Inhalt Then Return i
+                Next
             ElseIf Inhalt = Dokumentteile.e_Dokumentteile.FullDocument And gNumberOfPages = 0 Then
                 Return -1
             Else
@@ -704,7 +707,7 @@ Public Class Patent
                 Try
                     startapp.Start()
                 Catch ex As Exception
-
+                    Throw
                 End Try
             End Sub
             Public Sub StopDownload()

@@ -195,9 +195,9 @@ Friend Class Threadverwaltung
         Dim t As Threading.Thread
         For I = 0 To gArrThreadsRunning.Count - 1
             t = DirectCast(gArrThreadsRunning(I), Threading.Thread)
-            ' Only threads in exactly the Running state are aborted. The rest are just dropped
-            ' from the list and no longer count against the limit.
-            If t.ThreadState = Threading.ThreadState.Running Then
+            ' ThreadState is a set of flags, so sleeping, waiting and background threads are
+            ' aborted too; only threads that have already stopped are left alone.
+            If (t.ThreadState And Threading.ThreadState.Stopped) = 0 Then
                 t.Abort()
             End If
         Next
