@@ -66,16 +66,17 @@ Public Class UninstallTests
     End Sub
 
     <Fact>
-    Public Sub Ja_StartmenueNichtLoeschbar_FehlerUndKeineErfolgsmeldung()
+    Public Sub Ja_StartmenueUndDatenordnerNichtLoeschbar_FehlerUndKeineErfolgsmeldung()
         ZieleAnlegen()
         ' A file name that is no valid UTF-8 cannot be removed through the runtime, so the folder stays.
-        Bash("touch '/belremex ixvorix/'$'\xff'")
+        Bash("touch '/belremex ixvorix/'$'\xff' '" & gAppDir & "/'$'\xff'")
         Try
             Dim Texte As List(Of String) = Bedienen(True)
-            Assert.Single(Texte)
-            Assert.StartsWith("Error:", Texte(0))
+            Assert.Equal(2, Texte.Count)
+            Assert.All(Texte, Sub(t) Assert.StartsWith("Error:", t))
             Assert.False(File.Exists(gLink))
             Assert.True(Directory.Exists(gStartmenu))
+            Assert.True(Directory.Exists(gAppDir))
         Finally
             Bash("rm -rf '/belremex ixvorix'")
         End Try

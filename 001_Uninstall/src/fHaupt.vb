@@ -143,16 +143,16 @@ Public Class fHaupt
             MsgBox("Error:" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Application.ProductName)
         End Try
 
-        ' Failures here are swallowed and do not set lAbortFlag, so the success message can still
-        ' appear.
         Try
             If lAppDirBelremex <> "" Then
                 Directory.Delete(lAppDirBelremex, True)
             End If
         Catch ex As Exception
+            lAbortFlag = True
+            MsgBox("Error:" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Application.ProductName)
         End Try
 
-        ' Shown only when neither the shortcut nor the start-menu folder failed to delete.
+        ' Shown only when nothing failed to delete.
         If lAbortFlag = False Then MsgBox("'belremex ixvorix' has been successfully removed.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Application.ProductName)
 
         Me.Close()
