@@ -24,11 +24,10 @@ Public Class fHaupt
 
         Me.Text = Application.ProductName
 
-        Dim lCommandLineWithoutTestParameter As String = ""
+        Dim lCommandLine As String = ""
         Dim lCmdCounter As Integer
 
-        ' A non-zero count counts as True.
-        If My.Application.CommandLineArgs.Count Then
+        If My.Application.CommandLineArgs.Count > 0 Then
             If My.Application.CommandLineArgs.IndexOf("testmode=true") >= 0 Then
                 gDebugMode = True
             End If
@@ -37,9 +36,9 @@ Public Class fHaupt
             ' spaces reaches the restarted copy as several arguments.
             For lCmdCounter = 0 To My.Application.CommandLineArgs.Count - 1
                 If lCmdCounter > 0 Then
-                    lCommandLineWithoutTestParameter &= " "
+                    lCommandLine &= " "
                 End If
-                lCommandLineWithoutTestParameter &= My.Application.CommandLineArgs(lCmdCounter).ToString
+                lCommandLine &= My.Application.CommandLineArgs(lCmdCounter)
             Next
         End If
 
@@ -50,7 +49,7 @@ Public Class fHaupt
             ' the same arguments.
             Try
                 FileCopy(GetRunningUninstallApplicationPathName(), GetTempDir() & GetRunningUninstallApplicationName)
-                Process.Start(GetTempDir() & GetRunningUninstallApplicationName, lCommandLineWithoutTestParameter)
+                Process.Start(GetTempDir() & GetRunningUninstallApplicationName, lCommandLine)
             Catch ex As Exception
                 MsgBox("Error:" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Application.ProductName)
                 Me.Close()
@@ -97,7 +96,7 @@ Public Class fHaupt
 #End Region
 
 #Region "Forms"
-    Private Sub bnNo_Click( _
+    Private Sub bnCancel_Click( _
             ByVal sender As System.Object, _
             ByVal e As System.EventArgs _
             ) Handles bnCancel.Click
@@ -108,15 +107,15 @@ Public Class fHaupt
             ByVal sender As System.Object, _
             ByVal e As System.EventArgs _
             ) Handles bnContinue.Click
-        Dim lAppDirBelremex As String
+        Dim lAppDirZalteTia As String
         Dim lAppDesktopLinkFile As String
         Dim lStartmenuDirZalteTia As String
         Dim lAbortFlag As Boolean
 
         ' Only the "belremex ixvorix" subfolder is deleted. The parent "belremex" folder stays.
-        lAppDirBelremex = GetAppDirZalteTia()
+        lAppDirZalteTia = GetAppDirZalteTia()
         ' Missing targets are blanked and then skipped, so they cause no error message.
-        If Not Directory.Exists(lAppDirBelremex) Then lAppDirBelremex = ""
+        If Not Directory.Exists(lAppDirZalteTia) Then lAppDirZalteTia = ""
 
         lAppDesktopLinkFile = GetDesktopLinkFile()
         If Not File.Exists(lAppDesktopLinkFile) Then lAppDesktopLinkFile = ""
@@ -144,8 +143,8 @@ Public Class fHaupt
         End Try
 
         Try
-            If lAppDirBelremex <> "" Then
-                Directory.Delete(lAppDirBelremex, True)
+            If lAppDirZalteTia <> "" Then
+                Directory.Delete(lAppDirZalteTia, True)
             End If
         Catch ex As Exception
             lAbortFlag = True
