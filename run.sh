@@ -9,7 +9,7 @@ if [ -z "$DISPLAY" ]; then
 fi
 case "$1" in
   test) dotnet test Solution.slnx ;;
-  uninstall) dotnet build 001_Uninstall/src/Uninstall.vbproj && mono 001_Uninstall/src/bin/Debug/net48/Uninstall.exe ;;
+  uninstall) dotnet build Uninstall/src/Uninstall.vbproj && mono Uninstall/src/bin/Debug/net48/Uninstall.exe ;;
   zaltetia)
     dotnet build 002_zalteTia/src/zalteTia.vbproj -o out/zalteTia
     dotnet build stubs/setup/setup.vbproj -o out/updates

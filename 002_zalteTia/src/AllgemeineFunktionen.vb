@@ -14,7 +14,7 @@ Public Module AllgemeineFunktionen
     Public ReadOnly gGreenishColor As Color = Color.FromArgb(0, 140, 60)
 
     ''' <summary>
-    ''' The program's folder in the application-data folder, the one 001_Uninstall removes.
+    ''' The program's folder in the application-data folder, the one Uninstall removes.
     ''' </summary>
     Public Function AppDatenVerzeichnis() As String
         Return System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "belremex", "belremex ixvorix")
