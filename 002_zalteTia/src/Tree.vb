@@ -78,8 +78,7 @@ Public Class Tree
         If BatchIndex >= tv.Nodes.Count Then Return Nothing
         If PatentIndex >= tv.Nodes(BatchIndex).Nodes.Count Then Return Nothing
 
-        Dim lTag As Object = tv.Nodes(BatchIndex).Nodes(PatentIndex).Tag
-        Dim lNodeInfo As structNodeInfo = CType(lTag, structNodeInfo)
+        Dim lNodeInfo As structNodeInfo = CType(tv.Nodes(BatchIndex).Nodes(PatentIndex).Tag, structNodeInfo)
 
         Return lNodeInfo.Patent
     End Function
@@ -206,7 +205,7 @@ Public Class Tree
     Delegate Sub AddBatchResultsToTreeDelegate()
     ''' <summary>
     ''' Patents go into an existing folder node whose BatchName matches exactly, otherwise into a
-    ''' new one. GetBatchInfo(String) compares trimmed names, so names differing only in surrounding
+    ''' new one. GetBatchNode(String) compares trimmed names, so names differing only in surrounding
     ''' blanks match there but get separate folders here.
     ''' </summary>
     Private Sub AddBatchResultsToTree()
@@ -214,8 +213,7 @@ Public Class Tree
         Dim lNodeInfo As structNodeInfo
         Dim lNoBatchExisted As Boolean = False
         For lIndex1 As Integer = 0 To tv.Nodes.Count - 1
-            Dim lTag As Object = tv.Nodes(lIndex1).Tag
-            Dim lTagInfos As structNodeInfo = CType(lTag, structNodeInfo)
+            Dim lTagInfos As structNodeInfo = CType(tv.Nodes(lIndex1).Tag, structNodeInfo)
             If lTagInfos.BatchInfo.BatchName = gBatchInfo.BatchName Then
                 lBatchNode = tv.Nodes(lIndex1)
                 Exit For
@@ -324,8 +322,7 @@ Public Class Tree
         End If
         Dim SelectedNode As TreeNode = e.Node
 
-        Dim lTag As Object = SelectedNode.Tag
-        Dim lNodeInfo As structNodeInfo = CType(lTag, structNodeInfo)
+        Dim lNodeInfo As structNodeInfo = CType(SelectedNode.Tag, structNodeInfo)
 
         RaiseEvent SelectionChanged(lNodeInfo)
     End Sub
@@ -366,8 +363,7 @@ Public Class Tree
             Dim BatchNode As TreeNode = tv.Nodes(lIndex1)
             For lIndex2 As Integer = 0 To tv.Nodes(lIndex1).Nodes.Count - 1
                 Dim PatentNode As TreeNode = tv.Nodes(lIndex1).Nodes(lIndex2)
-                Dim lTag As Object = PatentNode.Tag
-                Dim TagInfo As structNodeInfo = CType(lTag, structNodeInfo)
+                Dim TagInfo As structNodeInfo = CType(PatentNode.Tag, structNodeInfo)
                 Dim elemPatent As fenreNor.Patent = TagInfo.Patent
                 If (Patent Is Nothing And Dokument Is Nothing) Or elemPatent Is Patent Then
                     NodeImageSet(PatentNode)
@@ -386,8 +382,7 @@ Public Class Tree
                     Dim DocumentNode As TreeNode
                     For lIndex3 As Integer = 0 To tv.Nodes(lIndex1).Nodes(lIndex2).Nodes.Count - 1
                         DocumentNode = tv.Nodes(lIndex1).Nodes(lIndex2).Nodes(lIndex3)
-                        Dim lDokument As Object = DocumentNode.Tag
-                        Dim lDokumentInfo As structNodeInfo = CType(lDokument, structNodeInfo)
+                        Dim lDokumentInfo As structNodeInfo = CType(DocumentNode.Tag, structNodeInfo)
                         elemDokument = lDokumentInfo.Dokument
                         If Dokument Is Nothing Or elemDokument Is Dokument Then
                             NodeImageSet(DocumentNode)
@@ -419,13 +414,6 @@ Public Class Tree
             gImageActiveState = 2
         Else
             gImageActiveState = 1
-        End If
-
-        Static lBlinkState As Integer
-        If lBlinkState = 7 Then
-            lBlinkState = 8
-        Else
-            lBlinkState = 7
         End If
 
         Dim gefunden As Boolean
@@ -538,8 +526,7 @@ Public Class Tree
         Dim lNodeInfo As structNodeInfo
         For lIndex1 As Integer = 0 To tv.Nodes.Count - 1
             For lIndex2 As Integer = 0 To tv.Nodes(lIndex1).Nodes.Count - 1
-                Dim lTag As Object = tv.Nodes(lIndex1).Nodes(lIndex2).Tag
-                lNodeInfo = CType(lTag, structNodeInfo)
+                lNodeInfo = CType(tv.Nodes(lIndex1).Nodes(lIndex2).Tag, structNodeInfo)
                 If lNodeInfo.Patent Is Patent Then
                     Return tv.Nodes(lIndex1).Nodes(lIndex2)
                 End If
@@ -558,11 +545,9 @@ Public Class Tree
         For lIndex1 As Integer = 0 To tv.Nodes.Count - 1
             For lIndex2 As Integer = 0 To tv.Nodes(lIndex1).Nodes.Count - 1
                 For lIndex3 As Integer = 0 To tv.Nodes(lIndex1).Nodes(lIndex2).Nodes.Count - 1
-                    Dim lTag As Object = tv.Nodes(lIndex1).Nodes(lIndex2).Nodes(lIndex3).Tag
-                    lNodeInfo = CType(lTag, structNodeInfo)
+                    lNodeInfo = CType(tv.Nodes(lIndex1).Nodes(lIndex2).Nodes(lIndex3).Tag, structNodeInfo)
                     If lNodeInfo.Dokument Is Document Then
-                        Dim lTagBatch As Object = tv.Nodes(lIndex1).Tag
-                        lBatchInfo = CType(lTagBatch, structNodeInfo)
+                        lBatchInfo = CType(tv.Nodes(lIndex1).Tag, structNodeInfo)
                         Return lBatchInfo.BatchInfo
                     End If
                 Next
@@ -576,11 +561,9 @@ Public Class Tree
         Dim lBatchInfo As structNodeInfo
         For lIndex1 As Integer = 0 To tv.Nodes.Count - 1
             For lIndex2 As Integer = 0 To tv.Nodes(lIndex1).Nodes.Count - 1
-                Dim lTag As Object = tv.Nodes(lIndex1).Nodes(lIndex2).Tag
-                lNodeInfo = CType(lTag, structNodeInfo)
+                lNodeInfo = CType(tv.Nodes(lIndex1).Nodes(lIndex2).Tag, structNodeInfo)
                 If lNodeInfo.Patent Is Pat Then
-                    Dim lTagBatch As Object = tv.Nodes(lIndex1).Tag
-                    lBatchInfo = CType(lTagBatch, structNodeInfo)
+                    lBatchInfo = CType(tv.Nodes(lIndex1).Tag, structNodeInfo)
                     Return lBatchInfo.BatchInfo
                 End If
             Next
@@ -590,25 +573,23 @@ Public Class Tree
 
     Public Function GetBatchInfo(ByVal NodeIndex As Integer) As structBatchInfo
         If NodeIndex >= tv.Nodes.Count Then Return Nothing
-        Dim lTagBatch As Object = tv.Nodes(NodeIndex).Tag
-        Dim lBatchInfo As structNodeInfo = CType(lTagBatch, structNodeInfo)
+        Dim lBatchInfo As structNodeInfo = CType(tv.Nodes(NodeIndex).Tag, structNodeInfo)
         Return lBatchInfo.BatchInfo
     End Function
 
     ''' <summary>
     ''' Walks up to the root and returns the folder node itself, not its info.
     ''' </summary>
-    Private Function GetBatchInfo(ByVal n As TreeNode) As TreeNode
+    Private Function GetBatchNode(ByVal n As TreeNode) As TreeNode
         Do While Not n.Parent Is Nothing
             n = n.Parent
         Loop
         Return n
     End Function
 
-    Public Function GetBatchInfo(ByVal Name As String) As TreeNode
+    Public Function GetBatchNode(ByVal Name As String) As TreeNode
         For Each n As TreeNode In tv.Nodes
-            Dim lTagBatch As Object = n.Tag
-            Dim lBatchInfo As structNodeInfo = CType(lTagBatch, structNodeInfo)
+            Dim lBatchInfo As structNodeInfo = CType(n.Tag, structNodeInfo)
             If lBatchInfo.BatchInfo.BatchName.Trim = Name.Trim Then Return n
         Next
         Return Nothing
@@ -661,14 +642,12 @@ Public Class Tree
         Dim Item As ToolStripItem = Nothing
         cmRemoveFolder.DropDownItems.Add("All folders", Nothing, AddressOf cmRemoveFolderAll_Click)
         If tv.Nodes.Count > 1 AndAlso Not tv.SelectedNode Is Nothing Then
-            If Not tv.SelectedNode Is Nothing Then
-                cmRemoveFolder.DropDownItems.Add("-")       '--- Separator
-                Dim lBatchFolder As TreeNode = GetBatchInfo(tv.SelectedNode)
+            cmRemoveFolder.DropDownItems.Add("-")       '--- Separator
+            Dim lBatchFolder As TreeNode = GetBatchNode(tv.SelectedNode)
 
-                Item = cmRemoveFolder.DropDownItems.Add("Selected folder: " & CType(lBatchFolder.Tag, structNodeInfo).BatchInfo.BatchName, Nothing, AddressOf cmRemoveFolderKonkret_Click)
-                Item.Tag = lBatchFolder
+            Item = cmRemoveFolder.DropDownItems.Add("Selected folder: " & CType(lBatchFolder.Tag, structNodeInfo).BatchInfo.BatchName, Nothing, AddressOf cmRemoveFolderKonkret_Click)
+            Item.Tag = lBatchFolder
 
-            End If
             cmRemoveFolder.DropDownItems.Add("-") '--- Separator
             For lIndex1 As Integer = 0 To tv.Nodes.Count - 1
                 Dim n As TreeNode = tv.Nodes(lIndex1)
@@ -745,7 +724,7 @@ Public Class Tree
 #End Region
 #Region "Contextmenü PDF Download"
     Private Sub cmPDFDownloadStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmPDFDownloadStart.Click
-        RaiseEvent PDFDownloadStart(CType(CType(tv.SelectedNode.Tag, structNodeInfo).Dokument, fenreNor.Patent.Dokument))
+        RaiseEvent PDFDownloadStart(CType(tv.SelectedNode.Tag, structNodeInfo).Dokument)
     End Sub
 
     Private Sub cmStopPDFDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmStopPDFDownload.Click
@@ -787,19 +766,17 @@ Public Class Tree
         Dim lImageState As String = Nothing
         Dim lNodeInfo As structNodeInfo
 
-        Dim lTag As Object = n.Tag
-        lNodeInfo = CType(lTag, structNodeInfo)
+        lNodeInfo = CType(n.Tag, structNodeInfo)
 
         Select Case lNodeInfo.Typ
             Case NodeType.Batch
                 Dim lLoadingFamily As Boolean = False
-                Dim lDSM As Boolean = False     '--- DownloadStatus Man
-                Dim lDSA As Boolean = False     '--- DownloadStatus Auto
-                Dim lDSM2 As Boolean = False     '--- DownloadStatus Man
+                Dim lAbortedError As Boolean = False
+                Dim lInProgress As Boolean = False
+                Dim lComplete As Boolean = False
                 Dim lDocumentRemarks As Boolean = False
                 For lIndex1 = 0 To n.Nodes.Count - 1
-                    Dim lTagBatch As Object = n.Nodes(lIndex1).Tag
-                    Dim lNodeInfoBatch As structNodeInfo = CType(lTagBatch, structNodeInfo)
+                    Dim lNodeInfoBatch As structNodeInfo = CType(n.Nodes(lIndex1).Tag, structNodeInfo)
                     Dim lElemPatent As fenreNor.Patent = lNodeInfoBatch.Patent
                     If lElemPatent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.Loading Then lLoadingFamily = True
                     For lIndex2 = 0 To lElemPatent.Dokumente.Count - 1
@@ -808,100 +785,100 @@ Public Class Tree
                         For lIndex3 = 0 To lElemDocument.Dateien.Count - 1
                             Select Case lElemDocument.Dateien(lIndex3).DownloadStatus
                                 Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.in_progress
-                                    lDSA = True
+                                    lInProgress = True
                                 Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.aborted_error
-                                    lDSM = True
+                                    lAbortedError = True
                                 Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.complete
-                                    lDSM2 = True
+                                    lComplete = True
                             End Select
                         Next
                     Next
                 Next
-                Dim c1 As String = "0"
-                Dim c2 As String = "0"
-                Dim c3 As String = "0"
-                If lDSM2 Then
-                    c1 = "2"
-                ElseIf lDSA Then
-                    c1 = "1"
+                Dim lDownloadDigit As String = "0"
+                Dim lBlinkDigit As String = "0"
+                Dim lRemarksDigit As String = "0"
+                If lComplete Then
+                    lDownloadDigit = "2"
+                ElseIf lInProgress Then
+                    lDownloadDigit = "1"
                 End If
 
-                If lDSM Or lLoadingFamily Then
-                    c2 = gImageActiveState.ToString
+                If lAbortedError Or lLoadingFamily Then
+                    lBlinkDigit = gImageActiveState.ToString
                 End If
-                If lDocumentRemarks Then c3 = "1"
-                lImageState = "B" & c1 & c2 & c3
+                If lDocumentRemarks Then lRemarksDigit = "1"
+                lImageState = "B" & lDownloadDigit & lBlinkDigit & lRemarksDigit
 
             Case NodeType.Patent
                 Dim lDocumentRemarks As Boolean = False
                 Dim lLoadingFamily As Boolean = lNodeInfo.Patent.FamilyDocumentStatus = fenreNor.Patent.enumFamilyDocumentStatus.Loading
 
-                Dim lDSM As Boolean = False     '--- DownloadStatus Man
-                Dim lDSA As Boolean = False     '--- DownloadStatus Auto
-                Dim lDSM2 As Boolean = False     '--- DownloadStatus Man
+                Dim lAbortedError As Boolean = False
+                Dim lInProgress As Boolean = False
+                Dim lComplete As Boolean = False
                 For lIndex2 = 0 To lNodeInfo.Patent.Dokumente.Count - 1
                     Dim lElemDocument As fenreNor.Patent.Dokument = lNodeInfo.Patent.Dokumente(lIndex2)
                     If Not lElemDocument.Remarks = Nothing Then lDocumentRemarks = True
                     For lIndex3 = 0 To lElemDocument.Dateien.Count - 1
                         Select Case lElemDocument.Dateien(lIndex3).DownloadStatus
                             Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.in_progress
-                                lDSA = True
+                                lInProgress = True
                             Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.aborted_error
-                                lDSM = True
+                                lAbortedError = True
                             Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.complete
-                                lDSM2 = True
+                                lComplete = True
                         End Select
                     Next
                 Next
 
-                Dim c1 As String = "0"
-                Dim c2 As String = "0"
-                Dim c3 As String = "0"
-                If lDSM2 Then
-                    c1 = "2"
-                ElseIf lDSA Then
-                    c1 = "1"
+                Dim lDownloadDigit As String = "0"
+                Dim lBlinkDigit As String = "0"
+                Dim lRemarksDigit As String = "0"
+                If lComplete Then
+                    lDownloadDigit = "2"
+                ElseIf lInProgress Then
+                    lDownloadDigit = "1"
                 End If
 
-                If lDSM Or lLoadingFamily Then
-                    c2 = gImageActiveState.ToString
+                If lAbortedError Or lLoadingFamily Then
+                    lBlinkDigit = gImageActiveState.ToString
                 End If
 
-                If lDocumentRemarks Then c3 = "1"
-                lImageState = "P" & c1 & c2 & c3
+                If lDocumentRemarks Then lRemarksDigit = "1"
+                lImageState = "P" & lDownloadDigit & lBlinkDigit & lRemarksDigit
 
             Case NodeType.Dokument
                 Dim lDocumentRemarks As Boolean = Not lNodeInfo.Dokument.Remarks = Nothing
 
-                Dim lDSM As Boolean = False     '--- DownloadStatus Man
-                Dim lDSA As Boolean = False     '--- DownloadStatus Auto
-                Dim lDSM2 As Boolean = False     '--- DownloadStatus Man
+                Dim lAbortedError As Boolean = False
+                Dim lInProgress As Boolean = False
+                Dim lComplete As Boolean = False
                 For lIndex3 = 0 To lNodeInfo.Dokument.Dateien.Count - 1
                     Select Case lNodeInfo.Dokument.Dateien(lIndex3).DownloadStatus
                         Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.in_progress
-                            lDSA = True
+                            lInProgress = True
                         Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.aborted_error
-                            lDSM = True
+                            lAbortedError = True
                         Case fenreNor.Patent.Dokument.Datei.EnumDownloadStatus.complete
-                            lDSM2 = True
+                            lComplete = True
                     End Select
                 Next
 
-                Dim c1 As String = "0"
-                Dim c2 As String = "0"
-                Dim c3 As String = "0"
-                If lDSM2 Then
-                    c1 = "2"
-                ElseIf lDSA Then
-                    c1 = "1"
+                Dim lDownloadDigit As String = "0"
+                Dim lBlinkDigit As String = "0"
+                Dim lRemarksDigit As String = "0"
+                If lComplete Then
+                    lDownloadDigit = "2"
+                ElseIf lInProgress Then
+                    lDownloadDigit = "1"
                 End If
 
-                If lDSM Then
-                    c2 = gImageActiveState.ToString
+                If lAbortedError Then
+                    lBlinkDigit = gImageActiveState.ToString
                 End If
 
-                If lDocumentRemarks Then c3 = "1"
-                lImageState = "D" & c1 & c2 & c3
+                If lDocumentRemarks Then lRemarksDigit = "1"
+                lImageState = "D" & lDownloadDigit & lBlinkDigit & lRemarksDigit
 
         End Select
 
