@@ -29,7 +29,7 @@ Public Class DokumentteileCombo
             If gDokTeile <> Wert Then
                 gDokTeile = Wert
                 gInhaltePause = True
-                Dim i, c As Integer
+                Dim c As Integer
                 Dim h As Boolean
                 For c = 0 To gDokTeileCheckboxen.Length - 1
                     'die CheckBox ist nur angehakt, wenn alle ihre Dokteile aktiviert sind
@@ -69,7 +69,7 @@ Public Class DokumentteileCombo
             cbHaupt.SelectedIndex = 0
 
             'Form und Panel für den DropDown-Bereich werden erstellt
-            Dim i, c As Integer
+            Dim i As Integer
             Dim Spalte1Left As Integer = 5
             Dim Spalte2Left As Integer = 25
             Dim Spalte1Top As Integer = 5
@@ -134,30 +134,30 @@ Public Class DokumentteileCombo
     End Sub
 
     Private Sub cbInhalte_CheckedChange(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim gx As fenreNor.Dokumentteile.e_Dokumentteile
-        Dim cbHproblem As Boolean = False
+        Dim Teile As fenreNor.Dokumentteile.e_Dokumentteile
+        Dim FullDocumentPriority As Boolean = False
         ' This is worked out before the pause check. Ticking the first checkbox lets the full
         ' document win over any other parts still ticked. Any other click drops the full-document
         ' bits instead.
         If gDokTeileCheckboxen(0).cb.Equals(sender) And gDokTeileCheckboxen(0).cb.Checked Then
-            cbHproblem = True
+            FullDocumentPriority = True
         End If
 
         ' This is set while the DokTeile setter syncs the checkboxes, so those programmatic
         ' changes do not re-enter the setter.
         If gInhaltePause Then Exit Sub
-        gx = GetCheckedDokumentteile()
-        gx = Normalisieren(gx, cbHproblem)
-        DokTeile = gx
+        Teile = GetCheckedDokumentteile()
+        Teile = Normalisieren(Teile, FullDocumentPriority)
+        DokTeile = Teile
 
     End Sub
     Private Function GetCheckedDokumentteile() As fenreNor.Dokumentteile.e_Dokumentteile
-        Dim g As Integer
-        Dim gx As fenreNor.Dokumentteile.e_Dokumentteile
-        For g = 0 To gDokTeileCheckboxen.Length - 1
-            If gDokTeileCheckboxen(g).cb.Checked Then gx = gx Or gDokTeileCheckboxen(g).Inhalt
+        Dim c As Integer
+        Dim Teile As fenreNor.Dokumentteile.e_Dokumentteile
+        For c = 0 To gDokTeileCheckboxen.Length - 1
+            If gDokTeileCheckboxen(c).cb.Checked Then Teile = Teile Or gDokTeileCheckboxen(c).Inhalt
         Next
-        Return gx
+        Return Teile
     End Function
 
 

@@ -242,7 +242,7 @@ Partial Public Class fDebug
         cbDivReq_countryType.Enabled = cbDivReq_countrySpecified.Checked
     End Sub
 
-    ''' <summary>A publication the OPS stand-in holds.</summary>
+    ''' <summary>Values of a request that gets an answer.</summary>
     Private Sub bnDivReq_FunktionierendeWerte_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bnDivReq_FunktionierendeWerte.Click
         cbDivReq_RequestTyp.SelectedItem = "full-cycle"
         cbDivReq_dataformat.SelectedItem = "epodoc"

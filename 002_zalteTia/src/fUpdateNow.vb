@@ -1,7 +1,7 @@
 Public Class fUpdateNow
 
     Delegate Sub CheckingFinishedDelegate(ByVal outputdata As lorvitoLicencingAndUpdating.structCallHomeOutput, ByVal fehler As Boolean)
-    Delegate Sub DownloadFinishedDelegate(ByVal fehler As Boolean)
+    Delegate Sub DownloadFinishedDelegate(ByVal erfolgreich As Boolean)
     Dim gObjCallHome As lorvitoLicencingAndUpdating.CallHome
     Dim gObjDownload As lorvitoLicencingAndUpdating.Download
     Dim gOutputData As lorvitoLicencingAndUpdating.structCallHomeOutput

@@ -3,9 +3,8 @@ Imports fenreNor
 Namespace My
     Partial Friend Class MyApplication
         Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
-            Dim anz As Integer
             Dim kmd As String
-            Dim tmp As Boolean
+            Dim UpdateSchonInstalliert As Boolean
 
             'Proxy-Einstellungen für Updates übernehmen
             WebRequest.DefaultWebProxy.Credentials = CredentialCache.DefaultNetworkCredentials
@@ -31,7 +30,6 @@ Namespace My
             End With
 
             'Kommandozeile auswerten:
-            anz = 0
             ' Each argument must match a switch exactly, including case, and unknown arguments are
             ' ignored.
             For Each kmd In My.Application.CommandLineArgs
@@ -46,13 +44,12 @@ Namespace My
                     Case "installupdate=no" 'bei Aufruf der Anwendung durch den Updater (Update schon aktualisiert, als . update-Ordner schon gelöscht)
                         ' Set when the updater launches the application after installing, so
                         ' neither installing nor cleanup runs again.
-                        tmp = True
+                        UpdateSchonInstalliert = True
                 End Select
-                anz += 1
             Next
 
             'Update laden?
-            If tmp = False Then
+            If UpdateSchonInstalliert = False Then
                 If UserSettings.Settings.AutoUpdate Then
                     If UpdateReadToInstall() Then
                         If UpdateInstall(False, False) Then
