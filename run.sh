@@ -11,7 +11,7 @@ case "$1" in
   test) dotnet test Solution.slnx ;;
   uninstall) dotnet build Uninstall/src/Uninstall.vbproj && mono Uninstall/src/bin/Debug/net48/Uninstall.exe ;;
   zaltetia)
-    dotnet build 002_zalteTia/src/zalteTia.vbproj -o out/zalteTia
+    dotnet build zalteTia/src/zalteTia.vbproj -o out/zalteTia
     dotnet build stubs/setup/setup.vbproj -o out/updates
     dotnet build stubs/OPSServer/OPSServer.vbproj -o out/ops
     cp stubs/updates/version.xml out/updates/
@@ -19,7 +19,7 @@ case "$1" in
     sed -e "s#https://www.belremex.com/updates/zalteTia/#file://$PWD/out/updates/#" \
         -e "s#http://www.belremex.com/pfpWebServices/#http://127.0.0.1:8730/pfpWebServices/#" \
         -e "s#https://ops.epo.org/#http://127.0.0.1:8730/#" \
-        002_zalteTia/src/App.config > out/zalteTia/zalteTia.exe.config
+        zalteTia/src/App.config > out/zalteTia/zalteTia.exe.config
     mono out/ops/OPSServer.exe 8730 ixvorix-key ixvorix-secret &
     trap "kill $!" EXIT
     export temp="${temp:-/tmp}"
