@@ -87,7 +87,6 @@ Public Class OPSAccessToken
             ' Any exception during the request is reported as unknownError instead of leaving the
             ' constructor.
             gResultCode = OPSResponseHeader.enumStatusCode.unknownError
-        Finally
         End Try
     End Sub
 
@@ -97,8 +96,8 @@ Public Class OPSAccessToken
     ''' </summary>
     Private Sub ParseJSONResponseForToken(ByVal str As String)
 
-        Dim tmp() As String
-        Dim tmp2() As String
+        Dim Zeilen() As String
+        Dim Paar() As String
 
         ' CR becomes LF so CRLF replies split the same way; braces and trailing commas are then
         ' stripped. Example: {LF "access_token": "abc", LF} leaves the line "access_token": "abc".
@@ -107,22 +106,22 @@ Public Class OPSAccessToken
         str = str.Replace(Chr(10) & "}", "")
         str = str.Replace("," & Chr(10), Chr(10))
 
-        tmp = str.Split(vbLf)
+        Zeilen = str.Split(vbLf)
 
-        For n As Integer = 0 To tmp.Count - 1
-            tmp(n) = tmp(n).Trim
-            tmp2 = tmp(n).Split(":")
+        For n As Integer = 0 To Zeilen.Count - 1
+            Zeilen(n) = Zeilen(n).Trim
+            Paar = Zeilen(n).Split(":")
             ' A line whose value contains a colon splits into more than two parts and is skipped.
-            If tmp2.Count = 2 Then
-                tmp2(0) = tmp2(0).Trim
-                tmp2(0) = tmp2(0).Trim(New String(""""))
-                tmp2(0) = tmp2(0).ToLower
-                tmp2(1) = tmp2(1).Trim
-                tmp2(1) = tmp2(1).Trim(New String(""""))
+            If Paar.Count = 2 Then
+                Paar(0) = Paar(0).Trim
+                Paar(0) = Paar(0).Trim(New String(""""))
+                Paar(0) = Paar(0).ToLower
+                Paar(1) = Paar(1).Trim
+                Paar(1) = Paar(1).Trim(New String(""""))
                 ' Only issued_at and access_token are stored; all other keys are ignored.
-                Select Case tmp2(0)
+                Select Case Paar(0)
                     Case "issued_at"
-                        gIssued_at = tmp2(1)
+                        gIssued_at = Paar(1)
                     Case "application_name"
                     Case "scope"
                     Case "status"
@@ -130,7 +129,7 @@ Public Class OPSAccessToken
                     Case "api_product_list"
                     Case "organization_id"
                     Case "access_token"
-                        gAccess_token = tmp2(1)
+                        gAccess_token = Paar(1)
                     Case "organization_name"
                     Case "refresh_count"
                     Case "developer.email"
@@ -148,15 +147,15 @@ Public Class OPSAccessToken
             Return Nothing
         End If
 
-        Dim asciiBytes() As Byte
+        Dim utf8Bytes() As Byte
         Dim strCredentials As String
 
         ' Key and secret are trimmed and joined as key:secret before UTF-8 and Base64 encoding.
         ' Example: "a:b" becomes "YTpi".
         strCredentials = ConsumerKey.Trim & ":" & ConsumerSecretKey.Trim
-        asciiBytes = Encoding.UTF8.GetBytes(strCredentials)
+        utf8Bytes = Encoding.UTF8.GetBytes(strCredentials)
 
-        Return Convert.ToBase64String(asciiBytes)
+        Return Convert.ToBase64String(utf8Bytes)
     End Function
 #End Region
 

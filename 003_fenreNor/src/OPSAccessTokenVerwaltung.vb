@@ -86,7 +86,7 @@ Public Class OPSAccessTokenVerwaltung
     End Sub
 
     Private Shared Sub GetToken()
-        Dim tmp As OPSAccessToken
+        Dim Token As OPSAccessToken
         Dim RetryCounter As Integer
 
         gTechnicalProblem = False
@@ -96,20 +96,20 @@ Public Class OPSAccessTokenVerwaltung
         Do
             RetryCounter += 1
 
-            tmp = New OPSAccessToken(gEPOConsumerKey, gEPOConsumerSecretKey)
+            Token = New OPSAccessToken(gEPOConsumerKey, gEPOConsumerSecretKey)
 
-            If tmp.ResultCode = OPSResponseHeader.enumStatusCode.OK And gEPOAccessToken Is Nothing Then
-                gEPOAccessToken = tmp.access_token
+            If Token.ResultCode = OPSResponseHeader.enumStatusCode.OK And gEPOAccessToken Is Nothing Then
+                gEPOAccessToken = Token.access_token
             End If
-        Loop While tmp.ResultCode = OPSResponseHeader.enumStatusCode.Timeout And RetryCounter < 3 And gEPOAccessToken Is Nothing
+        Loop While Token.ResultCode = OPSResponseHeader.enumStatusCode.Timeout And RetryCounter < 3 And gEPOAccessToken Is Nothing
 
         ' Rejected credentials are recorded separately from technical problems so the getter stops
         ' sending them.
-        If gEPOAccessToken Is Nothing And (tmp.ResultCode = OPSResponseHeader.enumStatusCode.CredentialsClientCrecentialsInvalid Or tmp.ResultCode = OPSResponseHeader.enumStatusCode.CredentialsClientIDInvalid) Then
+        If gEPOAccessToken Is Nothing And (Token.ResultCode = OPSResponseHeader.enumStatusCode.CredentialsClientCrecentialsInvalid Or Token.ResultCode = OPSResponseHeader.enumStatusCode.CredentialsClientIDInvalid) Then
             gCredentialsInvalid = True
         End If
-        If tmp.ResultCode <> OPSResponseHeader.enumStatusCode.OK Then
-            If gEPOAccessToken Is Nothing And tmp.ResultCode <> OPSResponseHeader.enumStatusCode.CredentialsClientCrecentialsInvalid And tmp.ResultCode <> OPSResponseHeader.enumStatusCode.CredentialsClientIDInvalid Then
+        If Token.ResultCode <> OPSResponseHeader.enumStatusCode.OK Then
+            If gEPOAccessToken Is Nothing And Token.ResultCode <> OPSResponseHeader.enumStatusCode.CredentialsClientCrecentialsInvalid And Token.ResultCode <> OPSResponseHeader.enumStatusCode.CredentialsClientIDInvalid Then
                 gTechnicalProblem = True
             End If
         End If
@@ -122,9 +122,9 @@ Public Class OPSAccessTokenVerwaltung
     ''' called after the getter has returned.
     ''' </summary>
     Private Shared Sub InitiateCallback()
-        If gCallbackTokenStatus Is Nothing = False Then
-            Dim tmp As New Threading.Thread(AddressOf DoCallback)
-            tmp.Start()
+        If gCallbackTokenStatus IsNot Nothing Then
+            Dim CallbackThread As New Threading.Thread(AddressOf DoCallback)
+            CallbackThread.Start()
 
         End If
     End Sub
