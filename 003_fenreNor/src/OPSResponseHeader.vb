@@ -219,7 +219,7 @@ Public Class OPSResponseHeader
             ' This is the fallback for any WebException. Headers read below can narrow it to a
             ' more specific code.
             gStatusCode = enumStatusCode.unknownError
-            gStatusDescription = webEx.Message.ToString
+            gStatusDescription = webEx.Message
 
             ' A timeout carries no response, so no headers are read and the code stays Timeout.
             If webEx.Status = WebExceptionStatus.Timeout Then
@@ -242,7 +242,7 @@ Public Class OPSResponseHeader
             For x = 0 To hwc.Keys.Count - 1
                 Dim strValue As String = hwc.GetValues(x)(0)
 
-                Select Case hwc.GetKey(x).ToString.ToUpper
+                Select Case hwc.GetKey(x).ToUpper
                     Case "Retry-After".ToUpper
                         ' Val reads the leading number and gives 0 for text that does not start
                         ' with a number. For example, "60" gives 60. RetryAfter stays 0 when the
@@ -337,7 +337,6 @@ Public Class OPSResponseHeader
                         Dim strStateDetail As String = Nothing
                         Dim ArrStateDetails() As String = Nothing
                         Dim arrSingleStateDetails() As String = Nothing
-                        Dim strService As String = Nothing
                         Dim xThrottlingServiceState As New strThrottlingServiceState
 
                         intKlammerOpen = strValue.IndexOf("(")
@@ -372,7 +371,6 @@ Public Class OPSResponseHeader
                                     ' parts: service, light and limit. Any other entry is skipped.
                                     arrSingleStateDetails = ArrStateDetails(x1).Split(":=".ToCharArray)
                                     If arrSingleStateDetails.Count = 3 Then
-                                        strService = arrSingleStateDetails(0).Trim
                                         ' The structure is reset for each entry so that values
                                         ' from the previous service do not carry over.
                                         xThrottlingServiceState = Nothing

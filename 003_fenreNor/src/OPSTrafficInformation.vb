@@ -191,11 +191,11 @@ Public Class OPSTrafficInformation
 
         ' Cap for any new pause: 100 ticks (about 10 s) with EPO credentials, otherwise 600 (about
         ' 60 s). The 500-tick pause below therefore becomes 100 with EPO credentials.
-        Dim SuspenstionCounterMax As Integer
+        Dim SuspensionCounterMax As Integer
         If OPSAccessTokenVerwaltung.UseEPOCredentials Then
-            SuspenstionCounterMax = 100
+            SuspensionCounterMax = 100
         Else
-            SuspenstionCounterMax = 600
+            SuspensionCounterMax = 600
         End If
 
         ' Top-Priorität: AnonymousQuotaPerMinute
@@ -203,7 +203,7 @@ Public Class OPSTrafficInformation
             ' A new pause is only set when none is running, so repeated rejections neither extend
             ' nor shorten the current one.
             If SuspensionCounter = 0 Then
-                SuspensionCounterSet(500, SuspenstionCounterMax)
+                SuspensionCounterSet(500, SuspensionCounterMax)
             End If
             ' Sonst ist beim nächsten Aufruf bei reloadToken wieder möglich,
             ' dass 5 neue Threads aufgrund des 0-setzens des zähler starten:
@@ -212,18 +212,18 @@ Public Class OPSTrafficInformation
             ' Hier ist das Austesten ganz egal, da es technisch gesehen
             ' funtionieren sollte, nur muss man dann auf Anweisung warten:
             If SuspensionCounter = 0 Then
-                SuspensionCounterSet(100, SuspenstionCounterMax)
+                SuspensionCounterSet(100, SuspensionCounterMax)
             End If
             TaskManager.gMaxVerbindungen = 1
         ElseIf gQuotas.Status_RegisteredQuotaPerWeek_Exceeded Then
             If SuspensionCounter = 0 Then
-                SuspensionCounterSet(100, SuspenstionCounterMax)
+                SuspensionCounterSet(100, SuspensionCounterMax)
             End If
             TaskManager.gMaxVerbindungen = 1
             ' 10 Anfragen ALLE waren black.
         ElseIf gServicesState.Images.PercentageLast10Requests_Black = 100 Then
             If SuspensionCounter = 0 Then
-                SuspensionCounterSet(100, SuspenstionCounterMax)
+                SuspensionCounterSet(100, SuspensionCounterMax)
             End If
             TaskManager.gMaxVerbindungen = 1
             ' Red ist lt. Tabelle ja etwas besser. Red dürfte eigentlich
@@ -235,7 +235,7 @@ Public Class OPSTrafficInformation
             ' NIEDRIGSTE Throttlingstufe! 
             If SuspensionCounter = 0 Then
                 ' 20 ticks, about 2 seconds.
-                SuspensionCounterSet(20, SuspenstionCounterMax)
+                SuspensionCounterSet(20, SuspensionCounterMax)
             End If
             TaskManager.gMaxVerbindungen = 1
 
@@ -243,7 +243,7 @@ Public Class OPSTrafficInformation
         ElseIf gServicesState.Images.PercentageLast10Requests_Yellow > 50 Then
             If SuspensionCounter = 0 Then
                 ' 10 ticks, about 1 second, and three connections are still allowed afterwards.
-                SuspensionCounterSet(10, SuspenstionCounterMax)
+                SuspensionCounterSet(10, SuspensionCounterMax)
             End If
             TaskManager.gMaxVerbindungen = 3
 
@@ -255,7 +255,7 @@ Public Class OPSTrafficInformation
         ElseIf LastStatusCode = OPSResponseHeader.enumStatusCode.DataSizePerIPSpike Then
             ' Reached only if none of the traffic-light conditions above matched.
             If SuspensionCounter = 0 Then
-                SuspensionCounterSet(100, SuspenstionCounterMax)
+                SuspensionCounterSet(100, SuspensionCounterMax)
             End If
             TaskManager.gMaxVerbindungen = 1
 
@@ -280,9 +280,9 @@ Public Class OPSTrafficInformation
     ''' between calls on this instance.
     ''' </summary>
     Private Sub UpdateMovingAverage(ByVal rh As OPSResponseHeader)
-        Static arr(50 - 1) As OPSResponseHeader.enumThrottlingTrafficLight
+        Const RingGroesse As Integer = 50
+        Static arrTrafficLights(RingGroesse - 1) As OPSResponseHeader.enumThrottlingTrafficLight
         Static intCurrentPos As Integer = -1
-        Const InklKurveZweiMalAnzahlLetzterAbgedeckt As Integer = 50
 
         Dim IgnoredValues, AmountGreen, AmountRed, AmountBlack, AmountYellow, I, k As Integer
 
@@ -296,12 +296,12 @@ Public Class OPSTrafficInformation
         ' 0.
         intCurrentPos += 1
 
-        If intCurrentPos = InklKurveZweiMalAnzahlLetzterAbgedeckt Then
+        If intCurrentPos = RingGroesse Then
             intCurrentPos = 0
         End If
 
         Try
-            arr(intCurrentPos) = rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight
+            arrTrafficLights(intCurrentPos) = rh.ThrottlingServiceState(OPSResponseHeader.enumThrottlingService.images).TrafficLight
 
         Catch ex As Exception
         End Try
@@ -312,10 +312,10 @@ Public Class OPSTrafficInformation
             I = intCurrentPos - k
             ' Wraps backwards into the ring. For example, position 3 with k = 5 gives 50 - 5 + 3 =
             ' 48.
-            If I < 0 Then I = InklKurveZweiMalAnzahlLetzterAbgedeckt - k + intCurrentPos
+            If I < 0 Then I = RingGroesse - k + intCurrentPos
             ' Until 10 (or 20) values have been stored, the window also reads slots never written,
             ' which hold the enum's default value.
-            Select Case arr(I)
+            Select Case arrTrafficLights(I)
                 Case OPSResponseHeader.enumThrottlingTrafficLight.green
                     AmountGreen += 1
 
@@ -345,8 +345,8 @@ Public Class OPSTrafficInformation
         For k = 10 To 20 - 1
             ' check Array:
             I = intCurrentPos - k
-            If I < 0 Then I = InklKurveZweiMalAnzahlLetzterAbgedeckt - k + intCurrentPos
-            Select Case arr(I)
+            If I < 0 Then I = RingGroesse - k + intCurrentPos
+            Select Case arrTrafficLights(I)
                 Case OPSResponseHeader.enumThrottlingTrafficLight.green
                     AmountGreen += 1
 
