@@ -143,12 +143,7 @@ Public Class Dokumentteile
                 t = DirectCast(Obj, DokumentteilObjekt)
             End If
             If (t.Dokumentteil = Inhaltsart) Then
-                Obj = gArr.Item(i)
-                If (Obj Is Nothing) Then
-                    Return New DokumentteilObjekt
-                Else
-                    Return DirectCast(Obj, DokumentteilObjekt)
-                End If
+                Return t
             End If
         Next
         Return New DokumentteilObjekt

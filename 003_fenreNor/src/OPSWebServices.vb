@@ -238,7 +238,7 @@ Public Class OPSWebServices
         Dim sRequest As String
 
         Dim docdbExtract As Patent.Dokument.struct_docdb
-        Dim doc_number_small, docdoc_number_small As String
+        Dim link_number_small, docdb_number_small As String
         Dim objDokumentteil, objDokumentteilInner As Patent.Dokument.structDokumentteil
 
 
@@ -308,9 +308,9 @@ Public Class OPSWebServices
                         'In Image-Link aber abgekürzte Schreibweise, z.B. statt US 2005/0125503A1 US 05/2005 0125503 A/
 
                         'Die Link-Nummer im Image-Link (8594488, US, /743)
-                        doc_number_small = System.Text.RegularExpressions.Regex.Replace(docdbExtract.DocNumber, "[0A-Z]", "")
+                        link_number_small = System.Text.RegularExpressions.Regex.Replace(docdbExtract.DocNumber, "[0A-Z]", "")
                         'Die größere Nummer in der XML-Ausgabe (05706271, EP, X)
-                        docdoc_number_small = System.Text.RegularExpressions.Regex.Replace(objDocument.DocumentID_docdb.DocNumber, "[0A-Z]", "")
+                        docdb_number_small = System.Text.RegularExpressions.Regex.Replace(objDocument.DocumentID_docdb.DocNumber, "[0A-Z]", "")
 
                         ' Country and kind must match, and the stripped link number must contain
                         ' the stripped docdb number. Otherwise the identifiers taken from the
@@ -318,7 +318,7 @@ Public Class OPSWebServices
                         ' value from the publication reference.
                         If objDocument.DocumentID_docdb.Country = docdbExtract.Country _
                         And objDocument.DocumentID_docdb.Kind = docdbExtract.Kind _
-                        And doc_number_small.Contains(docdoc_number_small) Then
+                        And link_number_small.Contains(docdb_number_small) Then
                             'Dasselbe Dokument, aber schön ausgeboten
                         Else
                             'Wir haben einen Teil des Dokumentes vor uns, das auch unter vernünftiger Nummer noch angeboten wird 
@@ -575,7 +575,7 @@ Public Class OPSWebServices
 
             ' A 413 response carries a details/resolution element. That value is appended to
             ' "family/" and requested instead of the original query.
-            If resRequest.ResponseHeader.StatusCode = CInt(413) Then
+            If resRequest.ResponseHeader.StatusCode = 413 Then
 
                 'Einfach mal über die Details loopen:
                 Dim sResolution As String = Nothing
@@ -587,11 +587,10 @@ Public Class OPSWebServices
                                 sResolution = xeSubSubEl.Value
                                 ' Stops scanning this details element only. A resolution in a
                                 ' later details sibling would overwrite sResolution.
-                                GoTo weiter
+                                Exit For
                             End If
                         Next
                     End If
-weiter:
                 Next
                 ' In Visual Basic, an empty string also equals Nothing, so an empty resolution
                 ' skips the second request.
@@ -812,11 +811,6 @@ weiter:
                 If sToken = OPSAccessTokenVerwaltung.EPOAccessToken Then OPSAccessTokenVerwaltung.RefreshToken()
             End If
         Catch e As Exception
-            If TaskManager.DebugMode Then
-
-            End If
-        Finally
-
         End Try
     End Function
 
