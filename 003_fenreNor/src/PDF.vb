@@ -425,8 +425,8 @@ Public Class PDF
             Dim Ergebnis As OPSWebServices.OPS_Result
             ' Example: ID X and page 3 request OPS_BasicURL & "X.pdf?range=3", which is a
             ' single-page PDF.
-            Dim ebd As String = Settings.OPS_BasicURL & gNr & ".pdf?range=" & gSeite.ToString
-            Ergebnis = OPSWebServices.REST_Request_Direkt(ebd)
+            Dim Url As String = Settings.OPS_BasicURL & gNr & ".pdf?range=" & gSeite.ToString
+            Ergebnis = OPSWebServices.REST_Request_Direkt(Url)
             If Ergebnis.ResponseHeader Is Nothing OrElse Ergebnis.ResponseHeader.StatusCode <> OPSResponseHeader.enumStatusCode.OK Then
                gCallback.Invoke(MeldungDownloadSeite.GetRequestFehler, gSeite, Nothing)
                Exit Sub

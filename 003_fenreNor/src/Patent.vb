@@ -68,12 +68,9 @@ Public Class Patent
 
     Private Sub LadeDokumente()
         Dim Fehler As OPSWebServices.OPS_Fehler
-        Fehler = OPSWebServices.OPS_Fehler.OK
-        Dim tmpFehler As OPSWebServices.OPS_Fehler
         Dim tmpOutput As OPSWebServices.OPS_Output
-        tmpFehler = OPSWebServices.REST_LadeDokumente(Me, AddressOf Me.CallbackStopRepeating)
-        Fehler = tmpFehler
-        If gLadeDokumenteStop = False And tmpFehler = OPSWebServices.OPS_Fehler.OK Then
+        Fehler = OPSWebServices.REST_LadeDokumente(Me, AddressOf Me.CallbackStopRepeating)
+        If gLadeDokumenteStop = False And Fehler = OPSWebServices.OPS_Fehler.OK Then
             If gSeedFamilyInquiry = Nothing Then gSeedFamilyInquiry = Me.Dokumente(0).Country + Me.Dokumente(0).Doc_Number
             If gLadeDokumenteMitFamilie = True Then 'Bei Familie des Dokuments
                 tmpOutput = LadeFamilienDokumente()
@@ -87,7 +84,7 @@ Public Class Patent
 
     Public Sub LadeDokumenteStop()
         gLadeDokumenteStop = True
-        If gLadeDokumenteThread Is Nothing = False Then
+        If gLadeDokumenteThread IsNot Nothing Then
             TaskManager.ThreadAusWaitlistEntfernen(gLadeDokumenteThread)
         End If
     End Sub
@@ -120,18 +117,16 @@ Public Class Patent
                     Dim tmpXMLResume As Xml.XmlDocument
                     tmpXMLResume = New Xml.XmlDocument
                     Dim Number, Country, Kind As String
-                    Dim tmpException As Exception
                     Try
                         tmpXMLResume.LoadXml(tmpOutput.ExceptionDetailXML)
-                        Number = tmpXMLResume.GetElementsByTagName("resolution")(0).FirstChild.FirstChild("doc-number").InnerText.ToString
-                        Country = tmpXMLResume.GetElementsByTagName("resolution")(0).FirstChild.FirstChild("country").InnerText.ToString
-                        Kind = tmpXMLResume.GetElementsByTagName("resolution")(0).FirstChild.FirstChild("kind").InnerText.ToString
+                        Number = tmpXMLResume.GetElementsByTagName("resolution")(0).FirstChild.FirstChild("doc-number").InnerText
+                        Country = tmpXMLResume.GetElementsByTagName("resolution")(0).FirstChild.FirstChild("country").InnerText
+                        Kind = tmpXMLResume.GetElementsByTagName("resolution")(0).FirstChild.FirstChild("kind").InnerText
 
                         Do
                             tmpOutput = OPSWebServices.REST_Lade_Familiendokumente_zu_Patent(Me, Number, Nothing)
                         Loop Until tmpOutput.Fehler = OPSWebServices.OPS_Fehler.OK Or tmpOutput.Fehler = OPSWebServices.OPS_Fehler.OPS_ERROR Or tmpOutput.Fehler = OPSWebServices.OPS_Fehler.Ambiguous Or gLadeDokumenteStop = True
                     Catch ex As Exception
-                        tmpException = ex
                         tmpOutput.Fehler = OPSWebServices.OPS_Fehler.OPS_ERROR
                     End Try
                 End If
@@ -448,9 +443,7 @@ Public Class Patent
             Return OPSWebServices.REST_Lade_PDF_Infos(Me)
         End Function
         Private Sub LadeDokumenteDetailsThread()
-            Dim tmpOPS_Fehler As OPSWebServices.OPS_Fehler
-            tmpOPS_Fehler = LadeDokumenteDetails()
-            gLadeDokumenteDetailsCallbackFunktion.Invoke(Me, tmpOPS_Fehler)
+            gLadeDokumenteDetailsCallbackFunktion.Invoke(Me, LadeDokumenteDetails())
         End Sub
         Delegate Sub LadeDokumenteDetailsCallback(ByVal Dokument As Dokument, ByVal Fehler As OPSWebServices.OPS_Fehler)
         Delegate Sub DateiHerunterladenCallback(ByVal Datei As Datei)
@@ -465,7 +458,7 @@ Public Class Patent
 
         Public Function DateiHerunterladen(ByVal Inhalt As Dokumentteile.e_Dokumentteile, ByVal Pfad As String, ByVal CallbackDelegate As DateiHerunterladenCallback) As Integer
             If gImageLink = Nothing Then Return -1
-            If GetDatei(Inhalt) Is Nothing = False Then
+            If GetDatei(Inhalt) IsNot Nothing Then
                 For i As Integer = 0 To gObjDateien.Count - 1
                     If gObjDateien.Item(i).Inhalt = Inhalt Then Return i
                 Next
@@ -583,28 +576,28 @@ Public Class Patent
             End Property
 
             Private Sub StartPDFDownload()
-                Dim BookmarkString() As PDF.structBookmarks = Nothing
+                Dim Bookmarks() As PDF.structBookmarks = Nothing
                 Dim tmpValue As Integer
-                tmpValue = Me.Inhalt And 1 'Herausfinden, ob es sich um ein Komplettdokument handelt
+                tmpValue = Me.Inhalt And Dokumentteile.e_Dokumentteile.FullDocument 'Herausfinden, ob es sich um ein Komplettdokument handelt
                 If tmpValue > 0 Then 'wenn Wert größer Null, dann handelt es sich um ein Komplett-PDF. Sonst muss es in Teilbereichen zusammengesucht werden
                     Dim i As Integer
                     For i = 1 To Me.Dokument.AnzahlDokumentteile - 1 'Von 1 bis Ende, den ersten Teil (Komplett = 0) überspringen
                         If Me.Dokument.GetDokumentteil(i).StartPage > 0 Then
                             'Stringarray für Bookmarks erstellen
-                            If BookmarkString Is Nothing Then
-                                ReDim Preserve BookmarkString(0)
+                            If Bookmarks Is Nothing Then
+                                ReDim Preserve Bookmarks(0)
                             Else
-                                ReDim Preserve BookmarkString(BookmarkString.Length)
+                                ReDim Preserve Bookmarks(Bookmarks.Length)
                             End If
-                            BookmarkString(BookmarkString.Length - 1).Text = Dokumentteile.GetByInhaltsart(Me.Dokument.GetDokumentteil(i).Dokumentteil).Anzeigetext
-                            BookmarkString(BookmarkString.Length - 1).Seite = Me.Dokument.GetDokumentteil(i).StartPage
+                            Bookmarks(Bookmarks.Length - 1).Text = Dokumentteile.GetByInhaltsart(Me.Dokument.GetDokumentteil(i).Dokumentteil).Anzeigetext
+                            Bookmarks(Bookmarks.Length - 1).Seite = Me.Dokument.GetDokumentteil(i).StartPage
 
                         End If
                     Next i
-                    If BookmarkString Is Nothing = False Then
-                        Array.Sort(BookmarkString, New BookmarkSortierer)
+                    If Bookmarks IsNot Nothing Then
+                        Array.Sort(Bookmarks, New BookmarkSortierer)
                     End If
-                    gPDF = New PDF.PDF_Dokument(Me.Dokument.ImageLink, 1, Me.Dokument.NumberOfPages, PfadDateiname, AddressOf DownloadCallbackFunktion, BookmarkString)
+                    gPDF = New PDF.PDF_Dokument(Me.Dokument.ImageLink, 1, Me.Dokument.NumberOfPages, PfadDateiname, AddressOf DownloadCallbackFunktion, Bookmarks)
                     gAnzahlSeiten = Me.Dokument.NumberOfPages
                 Else 'Es handelt sich um ein oder mehrere Teile eines Dokuments
                     Dim arrSeitenNummern As New ArrayList
@@ -613,13 +606,13 @@ Public Class Patent
                         tmpValue = Me.Inhalt And Me.Dokument.GetDokumentteil(i).Dokumentteil
                         If tmpValue > 0 Then
                             'Stringarray für Bookmarks erstellen
-                            If BookmarkString Is Nothing Then
-                                ReDim Preserve BookmarkString(0)
+                            If Bookmarks Is Nothing Then
+                                ReDim Preserve Bookmarks(0)
                             Else
-                                ReDim Preserve BookmarkString(BookmarkString.Length)
+                                ReDim Preserve Bookmarks(Bookmarks.Length)
                             End If
-                            BookmarkString(BookmarkString.Length - 1).Text = Dokumentteile.GetByInhaltsart(Me.Dokument.GetDokumentteil(i).Dokumentteil).Anzeigetext
-                            BookmarkString(BookmarkString.Length - 1).Seite = Me.Dokument.GetDokumentteil(i).StartPage
+                            Bookmarks(Bookmarks.Length - 1).Text = Dokumentteile.GetByInhaltsart(Me.Dokument.GetDokumentteil(i).Dokumentteil).Anzeigetext
+                            Bookmarks(Bookmarks.Length - 1).Seite = Me.Dokument.GetDokumentteil(i).StartPage
 
                             For ii = Me.Dokument.GetDokumentteil(i).StartPage To Me.Dokument.GetDokumentteil(i).EndPage
                                 arrSeitenNummern.Add(ii)
@@ -631,21 +624,21 @@ Public Class Patent
                     For i = arrSeitenNummern.Count - 1 To 1 Step -1
                         If CInt(arrSeitenNummern(i)) = CInt(arrSeitenNummern(i - 1)) Then arrSeitenNummern.RemoveAt(i)
                     Next
-                    Dim tmpArray() As Integer
-                    ReDim tmpArray(arrSeitenNummern.Count - 1)
-                    arrSeitenNummern.CopyTo(tmpArray)
+                    Dim Seiten() As Integer
+                    ReDim Seiten(arrSeitenNummern.Count - 1)
+                    arrSeitenNummern.CopyTo(Seiten)
 
 
-                    gAnzahlSeiten = tmpArray.Length
+                    gAnzahlSeiten = Seiten.Length
 
-                    If BookmarkString Is Nothing = False Then
-                        For i = 0 To BookmarkString.Length - 1
-                            BookmarkString(i).Seite = Array.IndexOf(tmpArray, BookmarkString(i).Seite) + 1
+                    If Bookmarks IsNot Nothing Then
+                        For i = 0 To Bookmarks.Length - 1
+                            Bookmarks(i).Seite = Array.IndexOf(Seiten, Bookmarks(i).Seite) + 1
                         Next
-                        Array.Sort(BookmarkString, New BookmarkSortierer)
+                        Array.Sort(Bookmarks, New BookmarkSortierer)
                     End If
 
-                    gPDF = New PDF.PDF_Dokument(Me.Dokument.ImageLink, tmpArray, PfadDateiname, AddressOf DownloadCallbackFunktion, BookmarkString)
+                    gPDF = New PDF.PDF_Dokument(Me.Dokument.ImageLink, Seiten, PfadDateiname, AddressOf DownloadCallbackFunktion, Bookmarks)
                 End If
                 gAnzahlSeitenGeladen = 0
                 gDownloadstatus = EnumDownloadStatus.in_progress
@@ -688,7 +681,7 @@ Public Class Patent
             Private Sub DownloadCallbackFunktion(ByVal Meldung As PDF.Meldung, ByVal pdfDokument As PDF.PDF_Dokument)
                 Select Case Meldung
                     Case PDF.Meldung.SeiteHeruntergeladen
-                        gAnzahlSeitenGeladen += +1
+                        gAnzahlSeitenGeladen += 1
                     Case PDF.Meldung.AbbruchManuell
                         gDownloadstatus = Datei.EnumDownloadStatus.aborted_manual
                     Case PDF.Meldung.MergingFehler, PDF.Meldung.AbbruchAttachmentEndeFehler, PDF.Meldung.AbbruchFileWriteFehler, PDF.Meldung.AbbruchGetRequestFehler, PDF.Meldung.AbbruchResponseFehler, PDF.Meldung.AbbruchSeiteNichtGefunden, PDF.Meldung.AbbruchStreamLeseFehler
@@ -704,11 +697,7 @@ Public Class Patent
                 Dim startapp As Process
                 startapp = New Process()
                 startapp.StartInfo.FileName = gPfadDateiname
-                Try
-                    startapp.Start()
-                Catch ex As Exception
-                    Throw
-                End Try
+                startapp.Start()
             End Sub
             Public Sub StopDownload()
                 If Me.DownloadStatus = Datei.EnumDownloadStatus.in_progress Then
