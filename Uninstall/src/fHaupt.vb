@@ -52,7 +52,6 @@ Public Class fHaupt
                 Process.Start(GetTempDir() & GetRunningUninstallApplicationName, lCommandLine)
             Catch ex As Exception
                 MsgBox("Error:" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Application.ProductName)
-                Me.Close()
             End Try
             ' Closing the main form ends this process, so the original exe stops running and its
             ' folder can be removed.
